@@ -1,0 +1,51 @@
+Partial Class frmCONFIG
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkVERAO As System.Windows.Forms.CheckBox
+    Friend WithEvents txtFIRMWARE As Galnelia.ControlsNet.secTEXT
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents cboMODELO As Galnelia.ControlsNet.secCOMBOBOX
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents txtVERSAO As Galnelia.ControlsNet.secTEXT
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents lblVERSAO As System.Windows.Forms.Label
+    Friend WithEvents chkSALVAR_USB As System.Windows.Forms.CheckBox
+    Friend WithEvents pnlSELECIONAR_DRIVE As Galnelia.ControlsNet.secPANEL
+    Friend WithEvents cboDRIVE As Galnelia.ControlsNet.secCOMBOBOX
+    Friend WithEvents lblTipoCorte As System.Windows.Forms.Label
+    Friend WithEvents btnDRIVE_FECHAR As Galnelia.ControlsNet.secBOTAO
+    Friend WithEvents btnDRIVE_OK As Galnelia.ControlsNet.secBOTAO
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents SecBOTAO1 As Galnelia.ControlsNet.secBOTAO
+    Friend WithEvents lnkRSA As System.Windows.Forms.LinkLabel
+    Friend WithEvents pnlRSA As Galnelia.ControlsNet.secPANEL
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents txtCHAVE_RSA As Galnelia.ControlsNet.secTEXT
+    Friend WithEvents txtEXPOENTE As Galnelia.ControlsNet.secTEXT
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents btnFECHAR_RSA As Galnelia.ControlsNet.secBOTAO
+    Friend WithEvents txtUSUARIO As Galnelia.ControlsNet.secTEXT
+    Friend WithEvents txtSENHA As Galnelia.ControlsNet.secTEXT
+    Friend WithEvents txtCPF As Galnelia.ControlsNet.secMASKED
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents txtPORTA As Galnelia.ControlsNet.secTEXT
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents cboTIPO_BIOMETRIA As Galnelia.ControlsNet.secCOMBOBOX
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents tbpCREDENCIAIS As System.Windows.Forms.TabPage
+    Friend WithEvents btnDESMARCAR_EQUIP As Galnelia.ControlsNet.secFLATBOTAO
+    Friend WithEvents btnMARCAR_EQUIP As Galnelia.ControlsNet.secFLATBOTAO
+    Friend WithEvents btnAPAGAR_EQUIP As Galnelia.ControlsNet.secBOTAO
+    Friend WithEvents btnLISTAR As Galnelia.ControlsNet.secBOTAO
+    Friend WithEvents dgvCREDENCIAIS As System.Windows.Forms.DataGridView
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents pnlDICA As Galnelia.ControlsNet.secPANEL
+    Friend WithEvents lblDICA As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents nudINTERVALO_RECEBER_REGISTROS As System.Windows.Forms.NumericUpDown
+End Class
