@@ -66,6 +66,11 @@ Public Class FuncionariosDigitais
 
     End Sub
 
+    ''' <summary>A connection to the database that SalvaDigital writes to.</summary>
+    Public Function RetornaConexao() As IDBConnection
+        Return New BancoDeDados().RetornarConexao
+    End Function
+
     Public Sub ApagarBiometriasIntegracao(ByVal funcionarioId As Integer)
         Call integracao.EnviarBiometriasIntegracao(funcionarioId, String.Empty, True)
     End Sub
