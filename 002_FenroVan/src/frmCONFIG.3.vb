@@ -274,6 +274,33 @@ Partial Public Class frmCONFIG
 
     End Function
 
+    ''' <summary>
+    ''' Writes the settings that the clock takes from a pen drive, one per line, to config.txt in the
+    ''' given folder, which ends with a backslash.
+    ''' </summary>
+    Private Sub SalvarDadosConfiguracoesArquivoTxt(ByVal caminho As String, ByVal configuracoes As Comunicacao.Configuracoes)
+
+        Using escritor As IO.StreamWriter = New IO.StreamWriter(caminho & "config.txt", False, System.Text.Encoding.Default)
+
+            escritor.WriteLine(configuracoes.VeraoInicio.ToString("dd/MM/yyyy"))
+            escritor.WriteLine(configuracoes.VeraoFim.ToString("dd/MM/yyyy"))
+            escritor.WriteLine(CInt(configuracoes.Avanco))
+            escritor.WriteLine(CInt(configuracoes.Corte))
+            escritor.WriteLine(configuracoes.TecladoHabilitado.ToString())
+            escritor.WriteLine(CInt(configuracoes.TecladoCodUsado))
+            escritor.WriteLine(CInt(configuracoes.TecladoAutenticacao))
+            escritor.WriteLine(configuracoes.CrachaHabilitado.ToString())
+            escritor.WriteLine(CInt(configuracoes.CrachaCodUsado))
+            escritor.WriteLine(CInt(configuracoes.CrachaAutenticacao))
+            escritor.WriteLine(CInt(configuracoes.BiometriaAutenticacao))
+            escritor.WriteLine(configuracoes.Habilitar1N.ToString())
+            escritor.WriteLine(CInt(configuracoes.Autenticacao1N))
+            escritor.WriteLine(configuracoes.Porta)
+
+        End Using
+
+    End Sub
+
     Private Sub ProcuraItemCombo(ByRef cbo As Galnelia.ControlsNet.secCOMBOBOX, ByVal ID As Integer)
 
         ' Clearing first leaves nothing selected when no row has the given id. Items must be

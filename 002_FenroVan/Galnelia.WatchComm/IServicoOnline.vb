@@ -1,0 +1,89 @@
+Imports System.ServiceModel
+Imports Galnelia.WatchComm.Comunicacao
+
+''' <summary>
+''' The online server's service: each clock operation of the screens, carried out by the server on
+''' the given equipment's clock. The lists and structures passed come back filled.
+''' </summary>
+<ServiceContract()>
+Public Interface IServicoOnline
+
+    <OperationContract()>
+    Function ObterStatusMadisDimep(ByVal numeroEquipamento As Integer, ByRef status As EstruturaStatus) As RetornoComunicacao
+
+    <OperationContract()>
+    Function ReceberConfiguracoesMadisDimep(ByVal numeroEquipamento As Integer, ByRef configuracoes As Configuracoes) As RetornoComunicacao
+
+    <OperationContract()>
+    Function EnviarConfiguracoesMadisDimep(ByVal numeroEquipamento As Integer, ByVal configuracoes As Configuracoes) As RetornoComunicacao
+
+    <OperationContract()>
+    Function EnviarConfiguracoesParciaisMadisDimep(ByVal numeroEquipamento As Integer, ByVal configuracoes As Configuracoes) As RetornoComunicacao
+
+    <OperationContract()>
+    Function EnviarDataHoraMadisDimep(ByVal numeroEquipamento As Integer) As RetornoComunicacao
+
+    <OperationContract()>
+    Function ReposicionarPonteiroMRPMadisDimep(ByVal numeroEquipamento As Integer) As RetornoComunicacao
+
+    <OperationContract(Name:="ReposicionarPonteiroMRPDataMadisDimep")>
+    Function ReposicionarPonteiroMRPMadisDimep(ByVal numeroEquipamento As Integer, ByVal data As DateTime) As RetornoComunicacao
+
+    <OperationContract(Name:="ReposicionarPonteiroMRPNsrMadisDimep")>
+    Function ReposicionarPonteiroMRPMadisDimep(ByVal numeroEquipamento As Integer, ByVal nsr As String) As RetornoComunicacao
+
+    <OperationContract()>
+    Function ObterCredenciaisMadisDimep(ByVal numeroEquipamento As Integer, ByRef credenciais As List(Of Credencial)) As RetornoComunicacao
+
+    <OperationContract()>
+    Function ApagarCadastroDeFuncionariosMadisDimep(ByVal numeroEquipamento As Integer) As RetornoComunicacao
+
+    <OperationContract(Name:="ApagarCadastroDeFuncionariosCredenciaisMadisDimep")>
+    Function ApagarCadastroDeFuncionariosMadisDimep(ByVal numeroEquipamento As Integer, ByVal credenciais As List(Of Credencial)) As RetornoComunicacao
+
+    <OperationContract()>
+    Function ObterStatusBobinaMadisDimep(ByVal numeroEquipamento As Integer) As RetornoComunicacao
+
+    <OperationContract()>
+    Function ReceberRegistrosMadisDimep(ByVal numeroEquipamento As Integer, ByRef batidas As List(Of Batida)) As RetornoComunicacao
+
+    <OperationContract()>
+    Function EnviarEmpresaMadisDimep(ByVal numeroEquipamento As Integer) As RetornoComunicacao
+
+    <OperationContract()>
+    Function EnviarFuncionariosMadisDimep(ByVal numeroEquipamento As Integer) As RetornoComunicacao
+
+    <OperationContract()>
+    Function ListarBiometriasMadisDimep(ByVal numeroEquipamento As Integer, ByRef biometrias As List(Of Biometria)) As RetornoComunicacao
+
+    <OperationContract()>
+    Function ApagarDigitaisMadisDimep(ByVal numeroEquipamento As Integer) As RetornoComunicacao
+
+    <OperationContract(Name:="ApagarDigitaisCodigosMadisDimep")>
+    Function ApagarDigitaisMadisDimep(ByVal numeroEquipamento As Integer, ByVal codigos As List(Of String)) As RetornoComunicacao
+
+    <OperationContract()>
+    Function EnviarDigitaisMadisDimep(ByVal numeroEquipamento As Integer, ByVal biometrias As List(Of Biometria)) As RetornoComunicacao
+
+    <OperationContract()>
+    Sub CancelarComunicacao(ByVal numeroEquipamento As String)
+
+End Interface
+
+Partial Public NotInheritable Class Utils
+
+    ''' <summary>
+    ''' The channel to the online server, open between CriarCanalComunicacaoOnline and
+    ''' FecharCanalComunicacaoOnline.
+    ''' </summary>
+    Public Shared Property ServicoOnline As IServicoOnline
+
+    Public Shared Sub CriarCanalComunicacaoOnline()
+        Throw New NotImplementedException()
+    End Sub
+
+    Public Shared Sub FecharCanalComunicacaoOnline(ByVal caminho As String)
+        Throw New NotImplementedException()
+    End Sub
+
+End Class
