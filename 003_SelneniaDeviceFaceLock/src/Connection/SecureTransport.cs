@@ -30,7 +30,7 @@ namespace Selnenia.Device.Connection
             new Queue<KeyValuePair<SecureTransaction, MessageParser>>();
         private AcceptTransactionCallback accept_;
         private uint last_id_;
-        private bool closed_;
+        private volatile bool closed_;
         private volatile bool disposed_;
 
         public SecureTransport (TcpClient client, byte[] key) {
@@ -97,7 +97,11 @@ namespace Selnenia.Device.Connection
             BitConverter.GetBytes(iv.Length + cipher.Length).CopyTo(frame, 0);
             iv.CopyTo(frame, 4);
             cipher.CopyTo(frame, 4 + iv.Length);
-            lock (stream_) stream_.Write(frame, 0, frame.Length);
+            lock (stream_) {
+                if (closed_)
+                    throw new IOException("the connection is closed");
+                stream_.Write(frame, 0, frame.Length);
+            }
         }
 
         void receive_frames () {
@@ -148,9 +152,11 @@ namespace Selnenia.Device.Connection
         }
 
         void close () {
-            client_.Close();
-            lock (lock_) {
+            lock (stream_) {
                 closed_ = true;
+                client_.Close();
+            }
+            lock (lock_) {
                 foreach (var transaction in open_.Values)
                     transaction.fail();
                 open_.Clear();
