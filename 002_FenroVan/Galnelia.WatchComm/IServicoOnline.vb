@@ -1,3 +1,5 @@
+Imports System.Configuration
+Imports System.Net.Sockets
 Imports System.ServiceModel
 Imports Galnelia.WatchComm.Comunicacao
 
@@ -78,12 +80,39 @@ Partial Public NotInheritable Class Utils
     ''' </summary>
     Public Shared Property ServicoOnline As IServicoOnline
 
+    ''' <summary>
+    ''' Opens a channel to the online server at the address of the setting EnderecoServidorOnline of
+    ''' the program's config file. A server that is not running raises EndpointNotFoundException here,
+    ''' on the caller's thread, before any operation is sent.
+    ''' </summary>
     Public Shared Sub CriarCanalComunicacaoOnline()
-        Throw New NotImplementedException()
+        Dim endereco As New EndpointAddress(ConfigurationManager.AppSettings("EnderecoServidorOnline"))
+        Try
+            Using conexao As New TcpClient(endereco.Uri.Host, endereco.Uri.Port)
+            End Using
+        Catch ex As SocketException
+            Throw New EndpointNotFoundException("Servidor online não encontrado em " & endereco.Uri.ToString(), ex)
+        End Try
+        ServicoOnline = ChannelFactory(Of IServicoOnline).CreateChannel(New BasicHttpBinding(), endereco)
     End Sub
 
+    ''' <summary>
+    ''' Closes the channel, aborting it when it has faulted; a failure is written to the error log in
+    ''' caminho.
+    ''' </summary>
     Public Shared Sub FecharCanalComunicacaoOnline(ByVal caminho As String)
-        Throw New NotImplementedException()
+        Dim canal = TryCast(ServicoOnline, ICommunicationObject)
+        If canal Is Nothing Then Return
+        Try
+            If canal.State = CommunicationState.Faulted Then
+                canal.Abort()
+            Else
+                canal.Close()
+            End If
+        Catch ex As Exception
+            canal.Abort()
+            GravarErro(ex, caminho)
+        End Try
     End Sub
 
 End Class

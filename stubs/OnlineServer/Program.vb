@@ -1,0 +1,26 @@
+' Stand-in for the online server that FenroVan reaches with /online (a server that commands the
+' clocks, not to be had). Usage: OnlineServer.exe port FenroVanFolder
+' It hosts Galnelia.WatchComm's service contract on 127.0.0.1 at that port, with BasicHttpBinding.
+Imports System.ServiceModel
+
+Public Module Program
+
+    Sub Main(ByVal args As String())
+        Dim host = Hospedar(CInt(args(0)), args(1))
+        Console.WriteLine("Servidor online em " & host.BaseAddresses(0).ToString())
+        Threading.Thread.Sleep(Threading.Timeout.Infinite)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the service at http://127.0.0.1:porta/ServicoOnline; each call works on the clocks of
+    ''' the equipment settings kept in pastaFenroVan.
+    ''' </summary>
+    Public Function Hospedar(ByVal porta As Integer, ByVal pastaFenroVan As String) As ServiceHost
+        If Not pastaFenroVan.EndsWith("\") Then pastaFenroVan &= "\"
+        Dim host As New ServiceHost(New ServicoOnline(pastaFenroVan), New Uri("http://127.0.0.1:" & porta & "/ServicoOnline"))
+        host.AddServiceEndpoint(GetType(Galnelia.WatchComm.IServicoOnline), New BasicHttpBinding(), "")
+        host.Open()
+        Return host
+    End Function
+
+End Module
