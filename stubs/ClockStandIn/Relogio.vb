@@ -50,14 +50,11 @@ Public Class Relogio
     Public ModoManutencao As Boolean
     ''' <summary>0 with paper, 1 little paper, 2 none.</summary>
     Public Bobina As Integer
-    Private m_diferencaHorario As TimeSpan
+    ''' <summary>The clock's time less this computer's.</summary>
+    Public DiferencaHorario As TimeSpan
     Private m_ouvinte As TcpListener
 
     Public ReadOnly Property Porta As Integer
-        Get
-            Return CType(m_ouvinte.LocalEndpoint, IPEndPoint).Port
-        End Get
-    End Property
 
     ''' <summary>
     ''' Reads a seed file of lines "funcionario;PIS;identifier;name", "biometria;PIS;finger 1;finger 2;
@@ -86,6 +83,7 @@ Public Class Relogio
     Public Sub Iniciar(porta As Integer)
         m_ouvinte = New TcpListener(IPAddress.Loopback, porta)
         m_ouvinte.Start()
+        _Porta = CType(m_ouvinte.LocalEndpoint, IPEndPoint).Port
         Configuracoes("Porta") = Me.Porta.ToString()
         Dim aceitar As New Thread(Sub()
                                       Try
@@ -143,7 +141,7 @@ Public Class Relogio
                     End If
                     pares.ForEach(Sub(p) Configuracoes(p(0)) = p(1))
                 Case "DATAHORA"
-                    m_diferencaHorario = LerData(campos(1)) - DateTime.Now
+                    DiferencaHorario = LerData(campos(1)) - DateTime.Now
                 Case "PONTEIRO"
                     Select Case campos(1)
                         Case "PRIMEIRO"
@@ -187,7 +185,7 @@ Public Class Relogio
     Private Function Status() As String()
         Dim total As Integer = Registros.Count
         Return {
-            "DataHora=" & (DateTime.Now + m_diferencaHorario).ToString(FormatoData, CultureInfo.InvariantCulture),
+            "DataHora=" & (DateTime.Now + DiferencaHorario).ToString(FormatoData, CultureInfo.InvariantCulture),
             "HorarioVeraoInicio=" & Configuracoes("VeraoInicio"), "HorarioVeraoFinal=" & Configuracoes("VeraoFim"),
             "CartaoHabilitado=" & Configuracoes("CrachaHabilitado"), "CartaoCredencialOuPis=" & Configuracoes("CrachaCodUsado"),
             "CartaoAutenticacao=" & Configuracoes("CrachaAutenticacao"), "TecladoHabilitado=" & Configuracoes("TecladoHabilitado"),

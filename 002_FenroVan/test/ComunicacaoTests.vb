@@ -1,0 +1,280 @@
+Imports System.IO
+Imports System.Text
+Imports ClockStandIn
+Imports Galnelia.WatchComm
+
+''' <summary>
+''' The clock jobs of the settings, sending, collection and paper-roll screens, through the screens'
+''' handlers, against the stand-in clock on a free port of 127.0.0.1.
+''' </summary>
+Public Class ComunicacaoTests
+    Implements IDisposable
+
+    Private Const Semente As String = "funcionario;12345678901;1001;MARIA SILVA
+funcionario;10987654321;1002;JOAO SOUZA
+biometria;12345678901;Indicador;Polegar;S1;TEMPLATEMARIA
+biometria;10987654321;Indicador;Polegar;S1;TEMPLATEJOAO
+registro;2026-01-05 08:00;12345678901
+registro;2026-01-05 12:00;10987654321
+registro;2026-01-06 08:01;12345678901
+"
+
+    Private ReadOnly m_pasta As String = PrepararSessao(1)
+    Private ReadOnly m_relogio As New Relogio()
+
+    ''' <summary>
+    ''' Starts the stand-in clock with the seed and more lines, and points the equipment's settings
+    ''' (biometric type Sagem) at it, with the model at that position of the model list.
+    ''' </summary>
+    Private Sub Ligar(Optional modelo As Integer = 0, Optional maisSemente As String = "")
+        File.WriteAllText(m_pasta & "semente.txt", Semente & maisSemente)
+        m_relogio.Carregar(m_pasta & "semente.txt")
+        m_relogio.Iniciar(0)
+        Configurar(modelo)
+    End Sub
+
+    ''' <summary>The settings file as frmCONFIG.SalvarConfigs writes it, with its default values.</summary>
+    Private Sub Configurar(Optional modelo As Integer = 0)
+        File.WriteAllLines(m_pasta & "configuracoes" & Sessao.NumeroEquipamento & ".txt",
+                           {"127.0.0.1", "", "", "0", "0", "False", "0", "0", "False", "0", "0", "0", "False", "0", "", modelo.ToString(),
+                            "False", "", "", "", "", "", m_relogio.Porta.ToString(), "2", ""}, Encoding.Default)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_relogio.Parar()
+    End Sub
+
+    <Fact>
+    Public Sub ConfiguracoesEnviadasVoltamAoReceber()
+        Ligar(maisSemente:="manutencao;1")
+
+        Using mensagens As New Mensagens(), tela As New frmCONFIG()
+            tela.Show()
+            tela.chkVERAO.Checked = True
+            tela.mskVERAO_INI.Text = "18/10/2026"
+            tela.mskVERAO_FIM.Text = "21/02/2027"
+            tela.cboAVANCO.SelectedIndex = 2
+            tela.cboTIPO_CORTE.SelectedIndex = 1
+            tela.chkHABILITAR_TECLADO.Checked = True
+            tela.cboTECLADO_COD_USADO.SelectedIndex = 1
+            tela.cboTECLADO_AUTENTICACAO.SelectedIndex = 3
+            tela.chkHABILITAR_CRACHA.Checked = True
+            tela.cboCRACHA_COD_USADO.SelectedIndex = 1
+            tela.cboCRACHA_AUTENTICACAO.SelectedIndex = 4
+            tela.cboBIOMETRIA_AUTENTICACAO.SelectedIndex = 1
+            tela.chkHABILITAR_1N.Checked = True
+            tela.cbo1N_AUTENTICACAO.SelectedIndex = 1
+
+            Chamar(tela, "btnENVIAR_Click")
+
+            Assert.Equal({"Configurações enviadas com sucesso"}, mensagens.Textos)
+        End Using
+
+        ' Back to the settings of a new installation, so what shows comes from the clock.
+        Configurar()
+        Using mensagens As New Mensagens(), tela As New frmCONFIG()
+            tela.Show()
+
+            Chamar(tela, "btnRECEBER_Click")
+
+            Assert.Equal({"Configurações recebidas com sucesso"}, mensagens.Textos)
+            Assert.Equal("True 18/10/2026 21/02/2027 2 1 True 1 3 True 1 4 1 True 1 01.03.07",
+                         String.Join(" ", tela.chkVERAO.Checked, tela.mskVERAO_INI.Text, tela.mskVERAO_FIM.Text, tela.cboAVANCO.SelectedIndex,
+                                     tela.cboTIPO_CORTE.SelectedIndex, tela.chkHABILITAR_TECLADO.Checked, tela.cboTECLADO_COD_USADO.SelectedIndex,
+                                     tela.cboTECLADO_AUTENTICACAO.SelectedIndex, tela.chkHABILITAR_CRACHA.Checked, tela.cboCRACHA_COD_USADO.SelectedIndex,
+                                     tela.cboCRACHA_AUTENTICACAO.SelectedIndex, tela.cboBIOMETRIA_AUTENTICACAO.SelectedIndex, tela.chkHABILITAR_1N.Checked,
+                                     tela.cbo1N_AUTENTICACAO.SelectedIndex, tela.txtFIRMWARE.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ForaDoModoDeManutencaoSoAsConfiguracoesParciaisVao()
+        Ligar()
+
+        Using mensagens As New Mensagens(), tela As New frmCONFIG()
+            tela.Show()
+            tela.cboAVANCO.SelectedIndex = 2
+            Chamar(tela, "btnENVIAR_Click")
+            tela.chkHABILITAR_TECLADO.Checked = True
+            Chamar(tela, "btnENVIAR_Click")
+
+            Assert.Equal({"Configurações enviadas com sucesso",
+                          "Para enviar as configurações será necessário que o REP esteja em modo de manutenção." & vbCrLf & vbCrLf &
+                          "Este procedimento deve ser feito pelo técnico na hora da instalação."}, mensagens.Textos)
+        End Using
+        Assert.Equal("2", m_relogio.Configuracoes("Avanco"))
+        Assert.Equal("False", m_relogio.Configuracoes("TecladoHabilitado"))
+
+        ' The clock itself refuses the full settings outside maintenance mode.
+        Dim retorno = New Comunicacao(1, m_pasta, "127.0.0.1").EnviarConfiguracoes(New Comunicacao.Configuracoes With {.TecladoHabilitado = True})
+        Assert.True(retorno.Erro)
+        Assert.Contains("modo de manutenção", retorno.MensagemErro)
+    End Sub
+
+    <Theory>
+    <InlineData(0, "Ocupação de Funcionários")>
+    <InlineData(2, "Quantidade de Usuários")>
+    Public Sub StatusPreencheAGradeNoLayoutDoModelo(modelo As Integer, propriedade As String)
+        Ligar(modelo)
+
+        Using mensagens As New Mensagens(), tela As New frmCONFIG()
+            tela.Show()
+
+            Chamar(tela, "btnSTATUS_Click")
+
+            Assert.Equal({"Status recebido com sucesso"}, mensagens.Textos)
+            Dim linhas = CType(tela.dgvSTATUS.DataSource, DataTable).Rows.Cast(Of DataRow)().ToLookup(Function(l) l("Propriedade").ToString(), Function(l) l("Valor").ToString())
+            Assert.Equal("2", linhas(propriedade).First())
+            Assert.Equal("01.03.07", linhas("Versão do Firmware").First())
+        End Using
+        Assert.Equal("00004000720000317", New Geral(1, m_pasta).ObterSerial())
+    End Sub
+
+    ''' <summary>frmRECEBER's collection, without the timer that ends the program after it.</summary>
+    Private Function Coletar() As String()
+        Using mensagens As New Mensagens(), tela As New frmRECEBER()
+            Chamar(tela, "frmRECEBER_Shown")
+            CType(Campo(tela, "_xTIMER"), Timer).Enabled = False
+
+            Chamar(tela, "Coletar")
+
+            Assert.Equal({"Recebimento dos dados concluído com sucesso"}, mensagens.Textos)
+        End Using
+        Return File.ReadAllLines(m_pasta & "registros.txt")
+    End Function
+
+    <Fact>
+    Public Sub RegistrosChegamUmaVezEDeNovoAposReposicionarOPonteiro()
+        Ligar()
+        Dim registros() As String = {"0000000013050120260800012345678901", "0000000023050120261200010987654321", "0000000033060120260801012345678901"}
+
+        Assert.Equal(registros, Coletar())
+        Assert.Equal(registros, Coletar())
+        Assert.Equal("3", New Geral(1, m_pasta).ObterUltimoNsr())
+
+        Using mensagens As New Mensagens(), tela As New frmCONFIG()
+            tela.Show()
+            tela.optNSR_PRIMEIRO.Checked = True
+            Chamar(tela, "btnENVIAR_REPOSICIONAR_Click")
+            Assert.Equal({"Ponteiro da MRP reposicionado com sucesso"}, mensagens.Textos)
+        End Using
+        Assert.Equal(registros.Concat(registros), Coletar())
+    End Sub
+
+    <Theory>
+    <InlineData("data", "06/01/2026", 3)>
+    <InlineData("nsr", "2", 2)>
+    Public Sub PonteiroVaiAoPrimeiroRegistroDoDiaOuAoNsr(opcao As String, valor As String, ponteiro As Integer)
+        Ligar()
+        m_relogio.Ponteiro = 4
+
+        Using mensagens As New Mensagens(), tela As New frmCONFIG()
+            tela.Show()
+            If opcao = "data" Then
+                tela.optNSR_DATA.Checked = True
+                tela.mskDATA_MRP.Text = valor
+            Else
+                tela.optNSR_NSR.Checked = True
+                tela.txtNSR.Text = valor
+            End If
+
+            Chamar(tela, "btnENVIAR_REPOSICIONAR_Click")
+
+            Assert.Equal({"Ponteiro da MRP reposicionado com sucesso"}, mensagens.Textos)
+        End Using
+        Assert.Equal(ponteiro, m_relogio.Ponteiro)
+    End Sub
+
+    <Fact>
+    Public Sub BobinaEscreveUmaLinhaPorRelogio()
+        Sessao.NumeroEquipamento = 0
+        Utils.ListaEquipamentosBobina.AddRange({1, 2})
+        Ligar(maisSemente:="bobina;1")
+
+        Using tela As New frmBOBINA()
+            Chamar(tela, "VerificaStatusBobina")
+        End Using
+        m_relogio.Parar()
+        Using tela As New frmBOBINA()
+            Chamar(tela, "VerificaStatusBobina")
+        End Using
+
+        Dim semConexao As String = String.Format("Não foi possível conectar ao equipamento (IP 127.0.0.1, porta {0})", m_relogio.Porta)
+        Assert.Equal({"1|Pouco papel na bobina", "2|Pouco papel na bobina", "1|" & semConexao, "2|" & semConexao},
+                     File.ReadAllLines(m_pasta & "status_bobina.txt", Encoding.Default))
+    End Sub
+
+    <Fact>
+    Public Sub DataEHoraDoComputadorVaoAoRelogio()
+        Ligar()
+        m_relogio.DiferencaHorario = TimeSpan.FromDays(-400)
+
+        Using mensagens As New Mensagens(), tela As New frmENVIAR()
+            tela.Show()
+
+            Chamar(tela, "lnkDATA_HORA_LinkClicked")
+
+            Assert.Equal({"Data e hora enviadas com sucesso"}, mensagens.Textos)
+        End Using
+        Assert.InRange(m_relogio.DiferencaHorario.TotalSeconds, -60, 0)
+    End Sub
+
+    <Fact>
+    Public Sub EmpresaDoArquivoVaiAoRelogio()
+        Ligar()
+        File.WriteAllText(m_pasta & "emp_sai.txt", "1" & "11222333000181" & "123456789012" & "INDÚSTRIA ACME LTDA".PadRight(150) & "SÃO PAULO - SP".PadRight(100) & vbCrLf, Encoding.Default)
+
+        Using mensagens As New Mensagens(MsgBoxResult.Yes), tela As New frmENVIAR()
+            tela.Show()
+
+            Chamar(tela, "lnkEMPRESA_LinkClicked")
+
+            Assert.Equal("Empresa enviada com sucesso", mensagens.Textos.Last())
+        End Using
+        Assert.Equal({"1", "11222333000181", "123456789012", "INDUSTRIA ACME LTDA", "SAO PAULO - SP"}, m_relogio.Empregador)
+    End Sub
+
+    <Fact>
+    Public Sub ListaCanceladaParaAposOItemEmCurso()
+        Ligar()
+        Dim comunicacao As New Comunicacao(1, m_pasta, "127.0.0.1")
+        AddHandler comunicacao.AtualizarStatusComunicacao, Sub(status) comunicacao.CancelarComunicacao()
+        Dim lista As New List(Of Comunicacao.Biometria)
+
+        Dim retorno = comunicacao.ListarBiometrias(lista)
+
+        Assert.Equal("Operação cancelada pelo usuário", retorno.MensagemErro)
+        Assert.Equal({"SG10987654321"}, lista.Select(Function(b) b.TemplateCodigo))
+    End Sub
+
+    <Theory>
+    <InlineData("frmCONFIG", "btnSTATUS_Click")>
+    <InlineData("frmCONFIG", "btnRECEBER_Click")>
+    <InlineData("frmCONFIG", "btnENVIAR_Click")>
+    <InlineData("frmCONFIG", "btnENVIAR_REPOSICIONAR_Click")>
+    <InlineData("frmCONFIG", "btnLISTAR_Click")>
+    <InlineData("frmCONFIG", "btnAPAGAR_EQUIP_Click")>
+    <InlineData("frmENVIAR", "lnkDATA_HORA_LinkClicked")>
+    <InlineData("frmENVIAR", "lnkEMPRESA_LinkClicked")>
+    <InlineData("frmENVIAR", "lnkFUNCIONARIOS_LinkClicked")>
+    <InlineData("frmRECEBER", "Coletar")>
+    Public Sub ComORelogioParadoCadaBotaoMostraOErroEOLogGuardaACausa(nomeTela As String, botao As String)
+        Ligar()
+        m_relogio.Parar()
+
+        Using mensagens As New Mensagens(MsgBoxResult.Yes), tela As Form = CType(Activator.CreateInstance(GetType(frmCONFIG).Assembly.GetType("FenroVan." & nomeTela)), Form)
+            If TypeOf tela Is frmRECEBER Then
+                Chamar(tela, "frmRECEBER_Shown")
+                CType(Campo(tela, "_xTIMER"), Timer).Enabled = False
+            Else
+                tela.Show()
+            End If
+
+            Chamar(tela, botao)
+
+            Assert.Equal(String.Format("Não foi possível conectar ao equipamento (IP 127.0.0.1, porta {0})", m_relogio.Porta), mensagens.Textos.Last())
+        End Using
+        Assert.Contains("Connection refused", File.ReadAllText(m_pasta & "erros.txt", Encoding.Default))
+    End Sub
+
+End Class
