@@ -25,8 +25,6 @@ Public Class frmBOBINA
         For Each EquipIDBobina As Integer In Galnelia.WatchComm.Utils.ListaEquipamentosBobina
 
             Dim equip As Integer = EquipIDBobina
-            ' Each equipment's IP comes from its own settings file.
-            m_geral = New Galnelia.WatchComm.Geral(equip, Sessao.CaminhoAplicacao)
 
             ' When ObterIp fails, the config message is recorded and no communication is tried.
             If (Not m_geral.ObterIp(m_IP_Equipamento)) Then
