@@ -23,6 +23,14 @@ namespace Ponto4DLL
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030002)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern ResultadoEnvio_VB5 EnviarJustificativas();
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_PreparaProgressoJustificativa(__Ponto4WebEnvioJustificativa_PreparaProgressoJustificativaEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_PreparaProgressoJustificativa(__Ponto4WebEnvioJustificativa_PreparaProgressoJustificativaEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_IncrementaProgressoJustificativa(__Ponto4WebEnvioJustificativa_IncrementaProgressoJustificativaEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_IncrementaProgressoJustificativa(__Ponto4WebEnvioJustificativa_IncrementaProgressoJustificativaEventHandler handler);
     }
 
     /// <summary>
@@ -68,6 +76,14 @@ namespace Ponto4DLL
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030006)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern ResultadoEnvio_VB5 EnviarEstruturasDoResponsavel([In] int responsavelId);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_IncrementaProgressoEstruturasResponsaveis(__Ponto4WebEnvioEstruRespon_IncrementaProgressoEstruturasResponsaveisEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_IncrementaProgressoEstruturasResponsaveis(__Ponto4WebEnvioEstruRespon_IncrementaProgressoEstruturasResponsaveisEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_PreparaProgressoEstruturasResponsaveis(__Ponto4WebEnvioEstruRespon_PreparaProgressoEstruturasResponsaveisEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_PreparaProgressoEstruturasResponsaveis(__Ponto4WebEnvioEstruRespon_PreparaProgressoEstruturasResponsaveisEventHandler handler);
     }
 
     /// <summary>
@@ -124,6 +140,14 @@ namespace Ponto4DLL
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030009)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern ResultadoEnvio_VB5 ExcluirFuncionario([In, MarshalAs(UnmanagedType.BStr)] string NFolha);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_PreparaProgressoFuncionario(__Ponto4WebFuncionarios_PreparaProgressoFuncionarioEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_PreparaProgressoFuncionario(__Ponto4WebFuncionarios_PreparaProgressoFuncionarioEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_IncrementaProgressoFuncionario(__Ponto4WebFuncionarios_IncrementaProgressoFuncionarioEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_IncrementaProgressoFuncionario(__Ponto4WebFuncionarios_IncrementaProgressoFuncionarioEventHandler handler);
     }
 
     [ComImport, Guid("CAB28D61-E6A3-4D94-9F0E-AB3E1FC72928"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
@@ -319,6 +343,14 @@ namespace Ponto4DLL
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030004)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern ResultadoEnvio_VB5 EnviarHorarios([In, MarshalAs(UnmanagedType.Struct)] object Funcionarios);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_IncrementaProgressoHorario(__Ponto4WebEnvioHorarios_IncrementaProgressoHorarioEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_IncrementaProgressoHorario(__Ponto4WebEnvioHorarios_IncrementaProgressoHorarioEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_PreparaProgressoHorario(__Ponto4WebEnvioHorarios_PreparaProgressoHorarioEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_PreparaProgressoHorario(__Ponto4WebEnvioHorarios_PreparaProgressoHorarioEventHandler handler);
     }
 
     [ComImport, Guid("A1D6DE6F-D8DA-4E7A-BCF5-AB5C71EE578E"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("Ponto4DLL.__Ponto4WebEnvioEstruturas\0\0")]
@@ -346,5 +378,13 @@ namespace Ponto4DLL
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x60030007)]
         [return: MarshalAs(UnmanagedType.Interface)]
         public virtual extern ResultadoEnvio_VB5 ExcluirEstrutura([In, MarshalAs(UnmanagedType.BStr)] string estruturaCodigo);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_IncrementaProgressoEstruturas(__Ponto4WebEnvioEstruturas_IncrementaProgressoEstruturasEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_IncrementaProgressoEstruturas(__Ponto4WebEnvioEstruturas_IncrementaProgressoEstruturasEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void add_PreparaProgressoEstruturas(__Ponto4WebEnvioEstruturas_PreparaProgressoEstruturasEventHandler handler);
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void remove_PreparaProgressoEstruturas(__Ponto4WebEnvioEstruturas_PreparaProgressoEstruturasEventHandler handler);
     }
 }

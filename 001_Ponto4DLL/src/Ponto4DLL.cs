@@ -276,6 +276,9 @@ namespace Ponto4DLL
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(0x60030007)]
 		public virtual extern bool RetornaDadosFuncionarioPeriodo([In] System.DateTime dataInicio, [In] System.DateTime dataFim, [In] int funcionarioId, [In, Out, MarshalAs(UnmanagedType.BStr)] ref string Funcao, [In, Out, MarshalAs(UnmanagedType.BStr)] ref string Departamento);
+
+		public virtual extern event __ArquivarCalculos_ProcessoTotalEventHandler ProcessoTotal;
+		public virtual extern event __ArquivarCalculos_ProcessoParcialEventHandler ProcessoParcial;
 	}
 
 	[ComImport]
@@ -330,6 +333,8 @@ namespace Ponto4DLL
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(0x6003000B)]
 		public virtual extern void Cancelar();
+
+		public virtual extern event __ExportarBatidas_ProcessoEventHandler Processo;
 	}
 
 	[ComImport]
