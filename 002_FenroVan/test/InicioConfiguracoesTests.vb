@@ -193,6 +193,20 @@ Public Class InicioConfiguracoesTests
     End Sub
 
     <Fact>
+    Public Sub CampoCheioPassaAoProximo()
+        PrepararSessao(1)
+        Using tela As New frmCONFIG()
+            tela.Show()
+            tela.txtPORTA.Focus()
+            tela.txtPORTA.Text = "3000"
+            Assert.True(tela.txtPORTA.Focused)
+
+            tela.txtPORTA.Text = "30001"
+            Assert.False(tela.txtPORTA.Focused)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TextosDosArquivosDeFuncionarios()
         Assert.Equal("11144477735", Utils.SomenteNumeros("111.444.777-35"))
         Assert.Equal("Joao da Conceicao", Utils.TirarAcentos("João da Conceição"))
