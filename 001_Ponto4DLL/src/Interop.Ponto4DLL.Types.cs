@@ -5,7 +5,6 @@ namespace Ponto4DLL
 
     // Class interfaces whose coclasses in Ponto4DLL.cs implement them. The files give no IID for
     // them, so they carry no Guid and are not ComImport.
-
     public interface _ArquivarCalculos
     {
         [DispId(0x60030000)] TResultadoSalvarConfigArquivarCalculos SalvaConfiguracoes([In] System.DateTime dataArquivar, [In, Out] ref Array respostaErroPeriodo);
@@ -63,7 +62,6 @@ namespace Ponto4DLL
     // an IID share it, as the runtime expects; the others cannot be ComImport without one, and
     // their CoClass attribute only records the tie.
 #pragma warning disable CS0684
-
     [CoClass(typeof(ArquivarCalculosClass))]
     public interface ArquivarCalculos : _ArquivarCalculos, __ArquivarCalculos_Event
     {
