@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Text
 Imports ClockStandIn
+Imports Galnelia.DBA
 Imports Galnelia.WatchComm
 
 ''' <summary>
@@ -10,13 +11,13 @@ Imports Galnelia.WatchComm
 Public Class ComunicacaoTests
     Implements IDisposable
 
-    Private Const Semente As String = "funcionario;12345678901;1001;MARIA SILVA
-funcionario;10987654321;1002;JOAO SOUZA
-biometria;12345678901;Indicador;Polegar;S1;TEMPLATEMARIA
-biometria;10987654321;Indicador;Polegar;S1;TEMPLATEJOAO
-registro;2026-01-05 08:00;12345678901
-registro;2026-01-05 12:00;10987654321
-registro;2026-01-06 08:01;12345678901
+    Private Const Semente As String = "funcionario;31000000001;1001;MARIA SILVA
+funcionario;31000000002;1002;JOAO SOUZA
+biometria;31000000001;Indicador;Polegar;S1;TEMPLATEMARIA
+biometria;31000000002;Indicador;Polegar;S1;TEMPLATEJOAO
+registro;2026-01-05 08:00;31000000001
+registro;2026-01-05 12:00;31000000002
+registro;2026-01-06 08:01;31000000001
 "
 
     Private ReadOnly m_pasta As String = PrepararSessao(1)
@@ -146,7 +147,7 @@ registro;2026-01-06 08:01;12345678901
     <Fact>
     Public Sub RegistrosChegamUmaVezEDeNovoAposReposicionarOPonteiro()
         Ligar()
-        Dim registros() As String = {"0000000013050120260800012345678901", "0000000023050120261200010987654321", "0000000033060120260801012345678901"}
+        Dim registros() As String = {"0000000013050120260800031000000001", "0000000023050120261200031000000002", "0000000033060120260801031000000001"}
 
         Assert.Equal(registros, Coletar())
         Assert.Equal(registros, Coletar())
@@ -187,9 +188,13 @@ registro;2026-01-06 08:01;12345678901
 
     <Fact>
     Public Sub BobinaEscreveUmaLinhaPorRelogio()
-        Sessao.NumeroEquipamento = 0
-        Utils.ListaEquipamentosBobina.AddRange({1, 2})
         Ligar(maisSemente:="bobina;1")
+        ' The screen reads the settings of the session's equipment, none in bob mode; each has its own.
+        For Each numero As Integer In {2, 0}
+            Sessao.NumeroEquipamento = numero
+            Configurar()
+        Next
+        Utils.ListaEquipamentosBobina.AddRange({1, 2})
 
         Using tela As New frmBOBINA()
             Chamar(tela, "VerificaStatusBobina")
@@ -234,17 +239,118 @@ registro;2026-01-06 08:01;12345678901
         Assert.Equal({"1", "11222333000181", "123456789012", "INDUSTRIA ACME LTDA", "SAO PAULO - SP"}, m_relogio.Empregador)
     End Sub
 
+    ''' <summary>The database without the employees, templates and identifiers of the PIS numbers these tests use.</summary>
+    Private Shared Function LimparBanco() As IDBConnection
+        Dim conexao As IDBConnection = New BancoDeDados().RetornarConexao()
+        For Each pis As String In {"31000000001", "31000000002", "31000000003", "31000000004", "31000000005"}
+            For Each funcionario As DataRow In conexao.RetornaTabela("select id from funcionarios where n_pis = @pis", New Dictionary(Of String, Object) From {{"pis", pis}}).Rows
+                conexao.Inicia_Delete("funcionarios_digitais")
+                conexao.Insere_Where("funcionario_id", funcionario("id"), TiposCampos.INT)
+                conexao.Atualiza()
+            Next
+            For Each tabela In {("funcionarios", "n_pis"), ("ultimo_envio_rep", "funcionario_pis")}
+                conexao.Inicia_Delete(tabela.Item1)
+                conexao.Insere_Where(tabela.Item2, pis, TiposCampos.STRING)
+                conexao.Atualiza()
+            Next
+        Next
+        Return conexao
+    End Function
+
+    Private Shared Function PisSelecionaveis(grade As DataGridView, coluna As String) As String()
+        Return grade.Rows.Cast(Of DataGridViewRow)().Select(Function(l) l.Cells(coluna).Value.ToString()).ToArray()
+    End Function
+
+    Private Shared Sub Selecionar(grade As DataGridView, coluna As String, valor As String)
+        For Each linha As DataGridViewRow In grade.Rows
+            linha.Selected = linha.Cells(coluna).Value.ToString() = valor
+        Next
+    End Sub
+
     <Fact>
-    Public Sub ListaCanceladaParaAposOItemEmCurso()
+    Public Sub FuncionariosEnviadosAparecemNaListaDeCredenciais()
+        ' PrintPoint III lists the credentials.
+        Ligar(modelo:=3)
+        Dim conexao As IDBConnection = LimparBanco()
+        conexao.Inicia_Insert("ultimo_envio_rep")
+        conexao.Insere_Campo("funcionario_pis", "31000000005", TiposCampos.STRING)
+        conexao.Insere_Campo("n_identificador", "777", TiposCampos.STRING)
+        conexao.Atualiza()
+        File.WriteAllLines(m_pasta & "fun_sai.txt", {"2001".PadRight(24) & "ANA LIMA".PadRight(50) & "31000000003".PadRight(21) & "N",
+                                                     "2002".PadRight(24) & "JOSÉ PRADO".PadRight(50) & "31000000004".PadRight(21) & "N",
+                                                     "0".PadRight(24) & "RUI COSTA".PadRight(50) & "31000000005".PadRight(21) & "E"}, Encoding.Default)
+
+        Using mensagens As New Mensagens(), tela As New frmENVIAR()
+            tela.Show()
+
+            Chamar(tela, "lnkFUNCIONARIOS_LinkClicked")
+
+            Assert.Equal({"Funcionários enviados com sucesso"}, mensagens.Textos)
+        End Using
+        Assert.Equal({"31000000003", "31000000004", "31000000005"}, File.ReadAllLines(m_pasta & "envio_ok.txt", Encoding.Default))
+        Assert.Equal("2002 31000000004 JOSE PRADO", String.Join(" ", m_relogio.Funcionarios("31000000004")))
+        Assert.Equal("777", m_relogio.Funcionarios("31000000005")(0))
+        Assert.Equal("2001", conexao.RetornaTabela("select n_identificador from ultimo_envio_rep where funcionario_pis = @pis",
+                                                   New Dictionary(Of String, Object) From {{"pis", "31000000003"}}).Rows(0)(0))
+
+        Using mensagens As New Mensagens(), tela As New frmCONFIG()
+            tela.Show()
+
+            Chamar(tela, "btnLISTAR_Click")
+
+            Assert.Equal({"31000000001", "31000000002", "31000000003", "31000000004", "31000000005"}, PisSelecionaveis(tela.dgvCREDENCIAIS, "Nº PIS/Pasep"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BiometriasDoRelogioSaoRecebidasNoBancoApagadasEEnviadasDeVolta()
         Ligar()
-        Dim comunicacao As New Comunicacao(1, m_pasta, "127.0.0.1")
-        AddHandler comunicacao.AtualizarStatusComunicacao, Sub(status) comunicacao.CancelarComunicacao()
-        Dim lista As New List(Of Comunicacao.Biometria)
+        Dim conexao As IDBConnection = LimparBanco()
+        For Each pis As String In {"31000000001", "31000000002"}
+            conexao.Inicia_Insert("funcionarios")
+            conexao.Insere_Campo("nome", "RELOGIO " & pis, TiposCampos.STRING)
+            conexao.Insere_Campo("n_pis", pis, TiposCampos.STRING)
+            conexao.Atualiza()
+        Next
 
-        Dim retorno = comunicacao.ListarBiometrias(lista)
+        Using mensagens As New Mensagens(MsgBoxResult.Yes), tela As New frmMANUTENCAO_BIOMETRIA()
+            tela.Show()
+            Chamar(tela, "btnLISTAR_Click")
+            Assert.Equal({"31000000001", "31000000002"}, PisSelecionaveis(tela.dgvDIGITAIS_EQUIPAMENTO, "Nº PIS/PASEP"))
 
-        Assert.Equal("Operação cancelada pelo usuário", retorno.MensagemErro)
-        Assert.Equal({"SG10987654321"}, lista.Select(Function(b) b.TemplateCodigo))
+            Chamar(tela, "btnMARCAR_EQUIP_Click")
+            Chamar(tela, "btnRECEBER_Click")
+            Dim sistema = tela.dgvDIGITAIS_SISTEMA.Rows.Cast(Of DataGridViewRow)().Select(Function(l) l.Cells("template_codigo").Value.ToString() & " " & l.Cells("template").Value.ToString())
+            Assert.Equal({"SG31000000001 TEMPLATEMARIA", "SG31000000002 TEMPLATEJOAO"}, sistema.Where(Function(t) t.StartsWith("SG3100000000")))
+
+            Selecionar(tela.dgvDIGITAIS_EQUIPAMENTO, "Nº PIS/PASEP", "31000000001")
+            Chamar(tela, "btnAPAGAR_Click")
+            Assert.Equal({"31000000002"}, m_relogio.Digitais.Keys)
+            Assert.Equal({"31000000002"}, PisSelecionaveis(tela.dgvDIGITAIS_EQUIPAMENTO, "Nº PIS/PASEP"))
+
+            Selecionar(tela.dgvDIGITAIS_SISTEMA, "template_codigo", "SG31000000001")
+            Chamar(tela, "btnENVIAR_Click")
+            Assert.Equal({"31000000001", "31000000002"}, PisSelecionaveis(tela.dgvDIGITAIS_EQUIPAMENTO, "Nº PIS/PASEP"))
+            Assert.Equal("TEMPLATEMARIA", m_relogio.Digitais("31000000001").Last())
+            Assert.Empty(mensagens.Textos)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CancelarParaALista()
+        Ligar()
+        LimparBanco()
+
+        Using mensagens As New Mensagens(), tela As New frmMANUTENCAO_BIOMETRIA()
+            tela.Show()
+            ' Clicks Cancelar as the first template arrives.
+            AddHandler CType(Campo(tela, "_m_comunicacao"), Comunicacao).AtualizarStatusComunicacao,
+                Sub(status) tela.Invoke(Sub() Chamar(tela, "btnCANCELAR_COMU_Click"))
+
+            Chamar(tela, "btnLISTAR_Click")
+
+            Assert.Equal({"Operação cancelada pelo usuário"}, mensagens.Textos)
+        End Using
     End Sub
 
     <Theory>
@@ -258,6 +364,9 @@ registro;2026-01-06 08:01;12345678901
     <InlineData("frmENVIAR", "lnkEMPRESA_LinkClicked")>
     <InlineData("frmENVIAR", "lnkFUNCIONARIOS_LinkClicked")>
     <InlineData("frmRECEBER", "Coletar")>
+    <InlineData("frmMANUTENCAO_BIOMETRIA", "btnLISTAR_Click")>
+    <InlineData("frmMANUTENCAO_BIOMETRIA", "btnAPAGAR_Click")>
+    <InlineData("frmMANUTENCAO_BIOMETRIA", "btnENVIAR_Click")>
     Public Sub ComORelogioParadoCadaBotaoMostraOErroEOLogGuardaACausa(nomeTela As String, botao As String)
         Ligar()
         m_relogio.Parar()
