@@ -303,6 +303,21 @@ registro;2026-01-06 08:01;31000000001
     End Sub
 
     <Fact>
+    Public Sub ApagarSemPrintPointIIIApagaTodosOsFuncionarios()
+        Ligar()
+
+        Using mensagens As New Mensagens(MsgBoxResult.Yes), tela As New frmCONFIG()
+            tela.Show()
+
+            Chamar(tela, "btnAPAGAR_EQUIP_Click")
+
+            Assert.Equal({"Deseja realmente excluir os cadastros?", "Funcionários excluídos com sucesso."}, mensagens.Textos)
+        End Using
+        Assert.Empty(m_relogio.Funcionarios)
+        Assert.Empty(m_relogio.Digitais)
+    End Sub
+
+    <Fact>
     Public Sub BiometriasDoRelogioSaoRecebidasNoBancoApagadasEEnviadasDeVolta()
         Ligar()
         Dim conexao As IDBConnection = LimparBanco()
