@@ -19,7 +19,7 @@ Public Class Relogio
                                                                      "CrachaHabilitado", "CrachaCodUsado", "CrachaAutenticacao",
                                                                      "BiometriaAutenticacao", "Habilitar1N", "Autenticacao1N"}
 
-    Public Class Registro
+    Private Class Registro
         Public Nsr As Integer
         Public DataHora As DateTime
         Public Pis As String
@@ -42,14 +42,14 @@ Public Class Relogio
     Public ReadOnly Funcionarios As New SortedDictionary(Of String, String())
     ''' <summary>Fingers 1 and 2, sensor and template, by PIS.</summary>
     Public ReadOnly Digitais As New SortedDictionary(Of String, String())
-    Public ReadOnly Registros As New List(Of Registro)
+    Private ReadOnly Registros As New List(Of Registro)
     ''' <summary>Document type, document, CEI, company name and place of work.</summary>
     Public Empregador As String()
     ''' <summary>The NSR that the next collection starts with.</summary>
     Public Ponteiro As Integer = 1
-    Public ModoManutencao As Boolean
+    Private ModoManutencao As Boolean
     ''' <summary>0 with paper, 1 little paper, 2 none.</summary>
-    Public Bobina As Integer
+    Private Bobina As Integer
     ''' <summary>The clock's time less this computer's.</summary>
     Public DiferencaHorario As TimeSpan
     Private m_ouvinte As TcpListener
