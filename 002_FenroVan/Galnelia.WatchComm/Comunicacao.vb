@@ -149,8 +149,8 @@ Public Class Comunicacao
     Public Event AtualizarStatusComunicacao(status As String)
 
     ''' <summary>
-    ''' The data-entry (keyboard and badge), biometric and 1:N authentication settings: the clock takes
-    ''' them only in maintenance mode, so a partial send leaves them out.
+    ''' The data-entry (keyboard and badge), biometric and 1:N authentication settings, which are changed
+    ''' only in maintenance mode: a partial send leaves them out.
     ''' </summary>
     Private Shared ReadOnly ConfiguracoesManutencao() As String = {"TecladoHabilitado", "TecladoCodUsado", "TecladoAutenticacao",
                                                                      "CrachaHabilitado", "CrachaCodUsado", "CrachaAutenticacao",
@@ -204,7 +204,7 @@ Public Class Comunicacao
         Return Executar(Sub(tcp) tcp.Execute("DATAHORA", DateTime.Now.ToString(FormatoData, CultureInfo.InvariantCulture)))
     End Function
 
-    ''' <summary>Every setting; the clock refuses it outside maintenance mode.</summary>
+    ''' <summary>Every setting, for a clock in maintenance mode.</summary>
     Public Function EnviarConfiguracoes(configuracoes As Configuracoes) As RetornoComunicacao
         Return Executar(Sub(tcp) tcp.Execute("GRAVAR_CONFIG", CamposConfiguracoes(configuracoes, False)))
     End Function

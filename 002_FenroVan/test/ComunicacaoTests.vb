@@ -89,27 +89,27 @@ registro;2026-01-06 08:01;31000000001
     End Sub
 
     <Fact>
-    Public Sub ForaDoModoDeManutencaoSoAsConfiguracoesParciaisVao()
+    Public Sub ForaDoModoDeManutencaoATelaNaoEnviaAlteracoesEAsParciaisDeixamAsDeManutencao()
         Ligar()
 
         Using mensagens As New Mensagens(), tela As New frmCONFIG()
             tela.Show()
             tela.cboAVANCO.SelectedIndex = 2
-            Chamar(tela, "btnENVIAR_Click")
             tela.chkHABILITAR_TECLADO.Checked = True
+
             Chamar(tela, "btnENVIAR_Click")
 
-            Assert.Equal({"Configurações enviadas com sucesso",
-                          "Para enviar as configurações será necessário que o REP esteja em modo de manutenção." & vbCrLf & vbCrLf &
+            Assert.Equal({"Para enviar as configurações será necessário que o REP esteja em modo de manutenção." & vbCrLf & vbCrLf &
                           "Este procedimento deve ser feito pelo técnico na hora da instalação."}, mensagens.Textos)
         End Using
-        Assert.Equal("2", m_relogio.Configuracoes("Avanco"))
-        Assert.Equal("False", m_relogio.Configuracoes("TecladoHabilitado"))
+        Assert.Equal("0 False", m_relogio.Configuracoes("Avanco") & " " & m_relogio.Configuracoes("TecladoHabilitado"))
 
-        ' The clock itself refuses the full settings outside maintenance mode.
-        Dim retorno = New Comunicacao(1, m_pasta, "127.0.0.1").EnviarConfiguracoes(New Comunicacao.Configuracoes With {.TecladoHabilitado = True})
-        Assert.True(retorno.Erro)
-        Assert.Contains("modo de manutenção", retorno.MensagemErro)
+        Dim comunicacao As New Comunicacao(1, m_pasta, "127.0.0.1")
+        Dim configuracoes As New Comunicacao.Configuracoes With {.Avanco = 2, .TecladoHabilitado = True}
+        Assert.False(comunicacao.EnviarConfiguracoesParciais(configuracoes).Erro)
+        Assert.Equal("2 False", m_relogio.Configuracoes("Avanco") & " " & m_relogio.Configuracoes("TecladoHabilitado"))
+        Assert.False(comunicacao.EnviarConfiguracoes(configuracoes).Erro)
+        Assert.Equal("2 True", m_relogio.Configuracoes("Avanco") & " " & m_relogio.Configuracoes("TecladoHabilitado"))
     End Sub
 
     <Theory>

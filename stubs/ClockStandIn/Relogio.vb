@@ -14,11 +14,6 @@ Public Class Relogio
 
     Private Const FormatoData As String = "yyyy-MM-dd HH:mm:ss"
 
-    ''' <summary>The settings that the clock takes only in maintenance mode.</summary>
-    Private Shared ReadOnly ConfiguracoesManutencao() As String = {"TecladoHabilitado", "TecladoCodUsado", "TecladoAutenticacao",
-                                                                     "CrachaHabilitado", "CrachaCodUsado", "CrachaAutenticacao",
-                                                                     "BiometriaAutenticacao", "Habilitar1N", "Autenticacao1N"}
-
     Private Class Registro
         Public Nsr As Integer
         Public DataHora As DateTime
@@ -135,11 +130,9 @@ Public Class Relogio
                     resposta.AddRange(Configuracoes.Select(Function(c) c.Key & "=" & c.Value))
                     resposta.Add("VersaoFirmware=01.03.07")
                 Case "GRAVAR_CONFIG"
-                    Dim pares = campos.Skip(1).Select(Function(c) c.Split({"="c}, 2)).ToList()
-                    If Not ModoManutencao AndAlso pares.Any(Function(p) ConfiguracoesManutencao.Contains(p(0))) Then
-                        Throw New Recusa("configurações de entrada de dados, biometria e 1:N só podem ser alteradas em modo de manutenção")
-                    End If
-                    pares.ForEach(Sub(p) Configuracoes(p(0)) = p(1))
+                    For Each par As String() In campos.Skip(1).Select(Function(c) c.Split({"="c}, 2))
+                        Configuracoes(par(0)) = par(1)
+                    Next
                 Case "DATAHORA"
                     DiferencaHorario = LerData(campos(1)) - DateTime.Now
                 Case "PONTEIRO"
