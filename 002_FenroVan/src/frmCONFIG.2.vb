@@ -554,7 +554,7 @@ Partial Public Class frmCONFIG
             Try
 
                 'Salva as credenciais do DatagridView
-                For Each row As DataGridViewRow In dgvCREDENCIAIS.Rows
+                For Each row As DataGridViewRow In dgvCREDENCIAIS.SelectedRows
                     lstCredenciais.Add(New Comunicacao.Credencial() With {
                                         .Identificador = row.Cells("Nº Identificador").Value.ToString,
                                         .Pis = row.Cells("Nº PIS/Pasep").Value.ToString

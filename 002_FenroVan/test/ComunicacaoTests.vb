@@ -293,13 +293,17 @@ registro;2026-01-06 08:01;31000000001
         Assert.Equal("2001", conexao.RetornaTabela("select n_identificador from ultimo_envio_rep where funcionario_pis = @pis",
                                                    New Dictionary(Of String, Object) From {{"pis", "31000000003"}}).Rows(0)(0))
 
-        Using mensagens As New Mensagens(), tela As New frmCONFIG()
+        Using mensagens As New Mensagens(MsgBoxResult.Yes), tela As New frmCONFIG()
             tela.Show()
-
             Chamar(tela, "btnLISTAR_Click")
+            Assert.Equal(m_relogio.Funcionarios.Keys, PisSelecionaveis(tela.dgvCREDENCIAIS, "Nº PIS/Pasep"))
+            Selecionar(tela.dgvCREDENCIAIS, "Nº PIS/Pasep", "31000000004")
 
-            Assert.Equal({"31000000001", "31000000002", "31000000003", "31000000004", "31000000005"}, PisSelecionaveis(tela.dgvCREDENCIAIS, "Nº PIS/Pasep"))
+            Chamar(tela, "btnAPAGAR_EQUIP_Click")
+
+            Assert.Equal({"31000000001", "31000000002", "31000000003", "31000000005"}, PisSelecionaveis(tela.dgvCREDENCIAIS, "Nº PIS/Pasep"))
         End Using
+        Assert.Equal({"31000000001", "31000000002", "31000000003", "31000000005"}, m_relogio.Funcionarios.Keys)
     End Sub
 
     <Fact>
