@@ -1,6 +1,10 @@
 Imports System.Configuration
 Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
 Imports System.ServiceModel
+Imports System.Threading.Tasks
 Imports Galnelia.WatchComm.Comunicacao
 
 ''' <summary>
@@ -80,6 +84,36 @@ Partial Public NotInheritable Class Utils
     ''' </summary>
     Public Shared Property ServicoOnline As IServicoOnline
 
+    Private Shared m_canal As IServicoOnline
+
+    ''' <summary>
+    ''' Carries each call to the channel out on a pool thread. Mono's HTTP client hands part of a
+    ''' call's completion to the caller's synchronization context, which a screen's thread, waiting
+    ''' for the answer, never runs: its next call on the server would wait for ever.
+    ''' </summary>
+    Private Class CanalForaDaTela
+        Inherits RealProxy
+
+        Private ReadOnly m_canal As IServicoOnline
+
+        Public Sub New(ByVal canal As IServicoOnline)
+            MyBase.New(GetType(IServicoOnline))
+            m_canal = canal
+        End Sub
+
+        Public Overrides Function Invoke(ByVal mensagem As IMessage) As IMessage
+            Dim chamada = CType(mensagem, IMethodCallMessage)
+            Dim argumentos() As Object = chamada.Args
+            Try
+                Dim retorno As Object = Task.Run(Function() chamada.MethodBase.Invoke(m_canal, argumentos)).GetAwaiter().GetResult()
+                Return New ReturnMessage(retorno, argumentos, argumentos.Length, chamada.LogicalCallContext, chamada)
+            Catch ex As TargetInvocationException
+                Return New ReturnMessage(ex.InnerException, chamada)
+            End Try
+        End Function
+
+    End Class
+
     ''' <summary>
     ''' Opens a channel to the online server at the address of the setting EnderecoServidorOnline of
     ''' the program's config file. A server that is not running raises EndpointNotFoundException here,
@@ -93,7 +127,8 @@ Partial Public NotInheritable Class Utils
         Catch ex As SocketException
             Throw New EndpointNotFoundException("Servidor online não encontrado em " & endereco.Uri.ToString(), ex)
         End Try
-        ServicoOnline = ChannelFactory(Of IServicoOnline).CreateChannel(New BasicHttpBinding(), endereco)
+        m_canal = ChannelFactory(Of IServicoOnline).CreateChannel(New BasicHttpBinding(), endereco)
+        ServicoOnline = CType(New CanalForaDaTela(m_canal).GetTransparentProxy(), IServicoOnline)
     End Sub
 
     ''' <summary>
@@ -101,7 +136,7 @@ Partial Public NotInheritable Class Utils
     ''' caminho.
     ''' </summary>
     Public Shared Sub FecharCanalComunicacaoOnline(ByVal caminho As String)
-        Dim canal = TryCast(ServicoOnline, ICommunicationObject)
+        Dim canal = TryCast(m_canal, ICommunicationObject)
         If canal Is Nothing Then Return
         Try
             If canal.State = CommunicationState.Faulted Then
