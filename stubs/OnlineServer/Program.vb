@@ -2,6 +2,7 @@
 ' clocks, not to be had). Usage: OnlineServer.exe port FenroVanFolder
 ' It hosts Galnelia.WatchComm's service contract on 127.0.0.1 at that port, with BasicHttpBinding.
 Imports System.ServiceModel
+Imports System.Threading.Tasks
 
 Public Module Program
 
@@ -19,7 +20,9 @@ Public Module Program
         If Not pastaFenroVan.EndsWith("\") AndAlso Not pastaFenroVan.EndsWith("/") Then pastaFenroVan &= "\"
         Dim host As New ServiceHost(New ServicoOnline(pastaFenroVan), New Uri("http://127.0.0.1:" & porta & "/ServicoOnline"))
         host.AddServiceEndpoint(GetType(Galnelia.WatchComm.IServicoOnline), New BasicHttpBinding(), "")
-        host.Open()
+        ' Mono's ServiceHost.Open leaves a transaction scope on the thread that opens it, which would
+        ' take in that thread's later database work: it opens on a thread of its own.
+        Task.Factory.StartNew(Sub() host.Open(), TaskCreationOptions.LongRunning).Wait()
         Return host
     End Function
 
