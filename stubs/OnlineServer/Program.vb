@@ -17,6 +17,7 @@ Public Module Program
     ''' the equipment settings kept in pastaFenroVan.
     ''' </summary>
     Public Function Hospedar(ByVal porta As Integer, ByVal pastaFenroVan As String) As ServiceHost
+        pastaFenroVan = IO.Path.GetFullPath(pastaFenroVan)
         If Not pastaFenroVan.EndsWith("\") AndAlso Not pastaFenroVan.EndsWith("/") Then pastaFenroVan &= "\"
         Dim host As New ServiceHost(New ServicoOnline(pastaFenroVan), New Uri("http://127.0.0.1:" & porta & "/ServicoOnline"))
         host.AddServiceEndpoint(GetType(Galnelia.WatchComm.IServicoOnline), New BasicHttpBinding(), "")
