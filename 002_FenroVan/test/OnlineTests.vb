@@ -110,6 +110,35 @@ Public Class OnlineTests
         Assert.Equal(New DateTime(2026, 1, 7, 17, 30, 0), batidas.Last().DataHora)
     End Sub
 
+    ''' <summary>
+    ''' Cancelar reaches the server while it lists: clicked as the first of two templates arrives
+    ''' there, it stops the list.
+    ''' </summary>
+    <Fact>
+    Public Sub CancelarParaAListaNoServidor()
+        Ligar(True)
+        m_relogio.Digitais("98765432100") = {"Indicador", "Polegar", "S1", "TEMPLATEJOAO"}
+
+        Using mensagens As New Mensagens(), tela As New frmMANUTENCAO_BIOMETRIA()
+            tela.Show()
+            ' The clock answers once this thread lets it go, when the server's Comunicacao for the
+            ' list is there to hook.
+            Threading.Monitor.Enter(m_relogio)
+            tela.BeginInvoke(Sub()
+                                 Dim emCurso = CType(Campo(m_servidor.SingletonInstance, "emCurso"), Concurrent.ConcurrentDictionary(Of Integer, Comunicacao))
+                                 While Not emCurso.ContainsKey(1)
+                                     Threading.Thread.Sleep(10)
+                                 End While
+                                 AddHandler emCurso(1).AtualizarStatusComunicacao, Sub(status) tela.Invoke(Sub() Chamar(tela, "btnCANCELAR_COMU_Click"))
+                                 Threading.Monitor.Exit(m_relogio)
+                             End Sub)
+
+            Chamar(tela, "btnLISTAR_Click")
+
+            Assert.Equal({"Operação cancelada pelo usuário"}, mensagens.Textos)
+        End Using
+    End Sub
+
     ''' <summary>Each overload of the pointer's operation reaches its own operation on the server.</summary>
     <Fact>
     Public Sub PonteiroPorNsrPorDataOuAoPrimeiro()

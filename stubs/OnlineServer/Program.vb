@@ -2,6 +2,8 @@
 ' clocks, not to be had). Usage: OnlineServer.exe port FenroVanFolder
 ' It hosts Galnelia.WatchComm's service contract on 127.0.0.1 at that port, with BasicHttpBinding.
 Imports System.ServiceModel
+Imports System.ServiceModel.Channels
+Imports System.ServiceModel.Dispatcher
 Imports System.Threading.Tasks
 
 Public Module Program
@@ -20,10 +22,18 @@ Public Module Program
         pastaFenroVan = IO.Path.GetFullPath(pastaFenroVan)
         If Not pastaFenroVan.EndsWith("\") AndAlso Not pastaFenroVan.EndsWith("/") Then pastaFenroVan &= "\"
         Dim host As New ServiceHost(New ServicoOnline(pastaFenroVan), New Uri("http://127.0.0.1:" & porta & "/ServicoOnline"))
-        host.AddServiceEndpoint(GetType(Galnelia.WatchComm.IServicoOnline), New BasicHttpBinding(), "")
+        ' BasicHttpBinding's elements, with CanaisParalelos so that a Cancelar is taken while a list runs.
+        Dim elementos As BindingElementCollection = New BasicHttpBinding().CreateBindingElements()
+        elementos.Insert(elementos.Count - 1, New CanaisParalelos())
+        host.AddServiceEndpoint(GetType(Galnelia.WatchComm.IServicoOnline), New CustomBinding(elementos), "")
         ' Mono's ServiceHost.Open leaves a transaction scope on the thread that opens it, which would
-        ' take in that thread's later database work: it opens on a thread of its own.
-        Task.Factory.StartNew(Sub() host.Open(), TaskCreationOptions.LongRunning).Wait()
+        ' take in that thread's later database work: it opens on a thread of its own. The service's
+        ' instance context opens there too: Mono opens it at the first call, which fails for a second
+        ' call that comes meanwhile.
+        Task.Factory.StartNew(Sub()
+                                  host.Open()
+                                  CType(host.ChannelDispatchers(0), ChannelDispatcher).Endpoints(0).DispatchRuntime.SingletonInstanceContext.Open()
+                              End Sub, TaskCreationOptions.LongRunning).Wait()
         Return host
     End Function
 
