@@ -84,6 +84,34 @@ Public Class OnlineTests
         Assert.False(File.Exists(m_pasta & "erros.txt"))
     End Sub
 
+    ''' <summary>
+    ''' The server as it is built and started, OnlineServer.exe in a process of its own with its own
+    ''' config, sends the employees of fun_sai.txt (their identifiers go to the database there).
+    ''' </summary>
+    <Fact>
+    Public Sub FuncionariosPeloServidorEmProcessoProprio()
+        Ligar(False)
+        File.WriteAllLines(m_pasta & "fun_sai.txt", {"3001".PadRight(24) & "LIA MOTA".PadRight(50) & "32000000001".PadRight(21) & "N"}, Text.Encoding.Default)
+        Dim inicio As New ProcessStartInfo(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OnlineServer.exe"),
+                                           New Uri(ConfigurationManager.AppSettings("EnderecoServidorOnline")).Port & " """ & m_pasta.TrimEnd(Path.DirectorySeparatorChar) & """") With {
+                                           .UseShellExecute = False, .RedirectStandardOutput = True}
+
+        Using servidor As Process = Process.Start(inicio)
+            Try
+                ' It writes its address once it is open.
+                servidor.StandardOutput.ReadLine()
+                Using mensagens As New Mensagens(), tela As New frmENVIAR()
+                    tela.Show()
+                    Chamar(tela, "lnkFUNCIONARIOS_LinkClicked")
+                    Assert.Equal({"Funcionários enviados com sucesso"}, mensagens.Textos)
+                End Using
+            Finally
+                servidor.Kill()
+            End Try
+        End Using
+        Assert.Equal("3001 32000000001 LIA MOTA", String.Join(" ", m_relogio.Funcionarios("32000000001")))
+    End Sub
+
     <Fact>
     Public Sub ContratoDevolveEstruturasEListasPreenchidas()
         Ligar(True)
