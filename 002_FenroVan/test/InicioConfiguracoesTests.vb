@@ -14,6 +14,7 @@ Public Class InicioConfiguracoesTests
     <InlineData("2 env /DataHora /ONLINE /outra", "frmENVIAR", 2, "datahora online silence", "")>
     <InlineData("3 REC /madis /online", "frmRECEBER", 3, "madis online", "")>
     <InlineData("bob=3,7", "frmBOBINA", 0, "", "3 7")>
+    <InlineData("bob=3,4 /online", "frmBOBINA", 0, "online", "3 4")>
     Public Sub InicioAbreATelaDoTipoComAsChaves(argumentos As String, tela As String, numero As Integer, ligadas As String, bobinas As String)
         PrepararSessao(0)
         Dim aplicacao = Global.FenroVan.My.MyProject.Application

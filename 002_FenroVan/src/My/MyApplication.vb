@@ -30,6 +30,8 @@ Namespace My
                     IO.File.Copy(Sessao.CaminhoAplicacao & "..\Interop.Ponto4DLL.dll", Sessao.CaminhoAplicacao & "Interop.Ponto4DLL.dll", True)
                 End If
 
+                ' Switches follow the screen's type, or the bob= list itself.
+                Dim primeiraChave As Integer = 2
                 ' With no arguments this index throws, and the catch below shows the parameter
                 ' error and exits.
                 If My.Application.CommandLineArgs(0).ToLower().StartsWith("bob") Then
@@ -42,37 +44,38 @@ Namespace My
                     Next
 
                     Utils.TipoSistema = "bob"
+                    primeiraChave = 1
                 Else
                     ' A non-numeric terminal number leaves zero rather than failing.
                     Integer.TryParse(My.Application.CommandLineArgs(0), Sessao.NumeroEquipamento)
                     Utils.TipoSistema = My.Application.CommandLineArgs(1)
+                End If
 
-                    If My.Application.CommandLineArgs.Count > 2 Then
-                        For i As Integer = 2 To My.Application.CommandLineArgs.Count - 1
-                            ' Switches match in any case; unknown ones are ignored.
-                            Select Case My.Application.CommandLineArgs(i).ToLower()
-                                Case "/datahora"
-                                    Utils.AgendDataHora = True
-                                Case "/lista"
-                                    Utils.AgendLista = True
-                                Case "/horarios"
-                                    Utils.AgendHorarios = True
-                                Case "/sirene"
-                                    Utils.AgendSirene = True
-                                Case "/coleta"
-                                    Utils.AgendColeta = True
-                                Case "/madis"
-                                    Utils.UsaMADIS = True
-                                Case "/online"
-                                    Sessao.ReportarEventosOnline = True
-                            End Select
-                        Next
-                    End If
+                If My.Application.CommandLineArgs.Count > primeiraChave Then
+                    For i As Integer = primeiraChave To My.Application.CommandLineArgs.Count - 1
+                        ' Switches match in any case; unknown ones are ignored.
+                        Select Case My.Application.CommandLineArgs(i).ToLower()
+                            Case "/datahora"
+                                Utils.AgendDataHora = True
+                            Case "/lista"
+                                Utils.AgendLista = True
+                            Case "/horarios"
+                                Utils.AgendHorarios = True
+                            Case "/sirene"
+                                Utils.AgendSirene = True
+                            Case "/coleta"
+                                Utils.AgendColeta = True
+                            Case "/madis"
+                                Utils.UsaMADIS = True
+                            Case "/online"
+                                Sessao.ReportarEventosOnline = True
+                        End Select
+                    Next
+                End If
 
-                    ' Any scheduled task switch runs silently; /madis and /online alone do not.
-                    If Utils.AgendDataHora OrElse Utils.AgendLista OrElse Utils.AgendHorarios OrElse Utils.AgendSirene OrElse Utils.AgendColeta Then
-                        Utils.Silence = True
-                    End If
+                ' Any scheduled task switch runs silently; /madis and /online alone do not.
+                If Utils.AgendDataHora OrElse Utils.AgendLista OrElse Utils.AgendHorarios OrElse Utils.AgendSirene OrElse Utils.AgendColeta Then
+                    Utils.Silence = True
                 End If
 
                 ' An unmatched type leaves no form, so the program exits.
