@@ -258,10 +258,11 @@ namespace Ponto4DLL {
    m_ConnectionPointContainer = ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)source);
   }
   /// <summary>
-  /// Only suppresses finalization; connections made by add_ stay open until the matching remove_
-  /// calls close them.
+  /// Unadvises every sink still advised and releases the connection point, then suppresses
+  /// finalization.
   /// </summary>
   public void Dispose() {
+   EventProviderCleanup.Release(this, ref m_ConnectionPoint, ref m_aEventSinkHelpers, (__clsEQUIPAMENTO_SinkHelper sink) => sink.m_dwCookie);
    System.GC.SuppressFinalize(this);
   }
  }

@@ -185,9 +185,11 @@ namespace Ponto4DLL {
    m_ConnectionPointContainer = ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)source);
   }
   /// <summary>
-  /// Only suppresses finalization; open connections are closed only by the remove_ calls.
+  /// Unadvises every sink still advised and releases the connection point, then suppresses
+  /// finalization.
   /// </summary>
   public void Dispose() {
+   EventProviderCleanup.Release(this, ref m_ConnectionPoint, ref m_aEventSinkHelpers, (__Ponto4WebEnvioCalculos_SinkHelper sink) => sink.m_dwCookie);
    System.GC.SuppressFinalize(this);
   }
  }

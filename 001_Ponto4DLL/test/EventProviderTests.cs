@@ -74,19 +74,10 @@ namespace Ponto4DLL.Tests
             Assert.Equal(3, twiceCalls.Count);
             Assert.Equal(3, onceCalls.Count);
 
-            if (attribute.EventProvider.GetMethod("Finalize", BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.DeclaredOnly) != null)
-            {
-                // Dispose unadvises what is left, then releases the connection point, which
-                // Marshal.ReleaseComObject refuses for the stand-in: it is no real COM object.
-                Assert.Throws<ArgumentException>(() => provider.Dispose());
-                Assert.Empty(source.Cookies(iid));
-            }
-            else
-            {
-                // These providers' Dispose leaves the connections to their remove_ calls.
-                provider.Dispose();
-                Assert.Equal(cookies.Skip(2), source.Cookies(iid));
-            }
+            // Dispose unadvises what is left, then releases the connection point, which
+            // Marshal.ReleaseComObject refuses for the stand-in: it is no real COM object.
+            Assert.Throws<ArgumentException>(() => provider.Dispose());
+            Assert.Empty(source.Cookies(iid));
         }
 
         /// <summary>
