@@ -25,17 +25,16 @@ Public Class frmBOBINA
         For Each EquipIDBobina As Integer In Galnelia.WatchComm.Utils.ListaEquipamentosBobina
 
             Dim equip As Integer = EquipIDBobina
+            ' Each equipment's IP comes from its own settings file.
+            m_geral = New Galnelia.WatchComm.Geral(equip, Sessao.CaminhoAplicacao)
 
             ' When ObterIp fails, the config message is recorded and no communication is tried.
             If (Not m_geral.ObterIp(m_IP_Equipamento)) Then
                 ' Arquivo INI não foi encontrado por isso não tentar se comunicar, retornar erro
                 InformaRespostaStatusBobina(EquipIDBobina, "Arquivo de configurações não encontrado")
             Else
-                ' One Comunicacao is created with the first IP obtained and reused for all later
-                ' equipment.
-                If (m_comunicacao Is Nothing) Then
-                    m_comunicacao = New Galnelia.WatchComm.Comunicacao(Sessao.NumeroEquipamento, Sessao.CaminhoAplicacao, m_IP_Equipamento)
-                End If
+                ' Each equipment gets a Comunicacao with its own IP and port.
+                m_comunicacao = New Galnelia.WatchComm.Comunicacao(equip, Sessao.CaminhoAplicacao, m_IP_Equipamento)
 
                 Dim RetornoComm As New Galnelia.WatchComm.Comunicacao.RetornoComunicacao
 

@@ -193,7 +193,9 @@ Partial Public Class frmCONFIG
                             'Envia configurações parciais
                             retorno = Utils.ServicoOnline.EnviarConfiguracoesParciaisMadisDimep(Sessao.NumeroEquipamento, _estruturaConfiguracoes)
                         End If
-                        retorno = Utils.ServicoOnline.EnviarDataHoraMadisDimep(Sessao.NumeroEquipamento)
+                        ' Date and time are sent too; an error of the settings is what the user sees.
+                        Dim retornoDataHora As Comunicacao.RetornoComunicacao = Utils.ServicoOnline.EnviarDataHoraMadisDimep(Sessao.NumeroEquipamento)
+                        If Not retorno.Erro Then retorno = retornoDataHora
                     Else
                         retorno = m_comunicacao.EnviarDataHora
 

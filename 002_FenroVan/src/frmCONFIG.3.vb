@@ -8,11 +8,12 @@ Partial Public Class frmCONFIG
         tbl.Columns.Add("caminho", GetType(String))
         tbl.Columns.Add("descricao", GetType(String))
 
-        ' Only removable drives are listed. If there are none, the combo is bound to an empty
+        ' Only removable drives that are ready are listed (one that is not, such as an empty card
+        ' reader, has no volume label to read). If there are none, the combo is bound to an empty
         ' table and nothing is selected.
         Dim removableDriveList As System.IO.DriveInfo() = System.IO.DriveInfo.GetDrives()
         For Each driveInfo As System.IO.DriveInfo In removableDriveList
-            If driveInfo.DriveType = IO.DriveType.Removable Then
+            If driveInfo.DriveType = IO.DriveType.Removable AndAlso driveInfo.IsReady Then
                 Dim caminho As String = driveInfo.Name
                 ' Name has the form "E:\", so the first character is the drive letter. Example: a
                 ' drive with no label shows as "Disco removível (E:)".

@@ -92,23 +92,25 @@ Public Class frmENVIAR
 
         HabilitaLinks(False)
         Try
-            Dim Task As Threading.Thread
+            Dim Task As Threading.Tasks.Task
             If Sessao.ReportarEventosOnline Then
                 Utils.CriarCanalComunicacaoOnline()
                 ' The send runs on a worker thread that writes its result into Retorno. The loop
                 ' below polls every 50 ms and pumps messages so the form keeps painting while the
-                ' device or service answers.
-                Task = New Threading.Thread(Sub() Retorno = Utils.ServicoOnline.EnviarDataHoraMadisDimep(Sessao.NumeroEquipamento))
+                ' device or service answers; what the send throws is thrown again after it, here,
+                ' for the Catch blocks.
+                Task = New Threading.Tasks.Task(Sub() Retorno = Utils.ServicoOnline.EnviarDataHoraMadisDimep(Sessao.NumeroEquipamento))
             Else
-                Task = New Threading.Thread(Sub() Retorno = m_comunicacao.EnviarDataHora())
+                Task = New Threading.Tasks.Task(Sub() Retorno = m_comunicacao.EnviarDataHora())
             End If
             Task.Start()
             ' DoEvents lets other clicks through while waiting. HabilitaLinks(False) above is what
             ' keeps a second send from starting on top of this one.
-            While Task.IsAlive
+            While Not Task.IsCompleted
                 Threading.Thread.Sleep(50)
                 Application.DoEvents()
             End While
+            Task.GetAwaiter().GetResult()
         Catch ex As System.ServiceModel.EndpointNotFoundException
             Retorno.Erro = True
             Retorno.MensagemErro = "Não foi possível conectar com o servidor online"
@@ -148,18 +150,19 @@ Public Class frmENVIAR
 
         HabilitaLinks(False)
         Try
-            Dim Task As Threading.Thread
+            Dim Task As Threading.Tasks.Task
             If Sessao.ReportarEventosOnline Then
                 Utils.CriarCanalComunicacaoOnline()
-                Task = New Threading.Thread(Sub() Retorno = Utils.ServicoOnline.EnviarEmpresaMadisDimep(Sessao.NumeroEquipamento))
+                Task = New Threading.Tasks.Task(Sub() Retorno = Utils.ServicoOnline.EnviarEmpresaMadisDimep(Sessao.NumeroEquipamento))
             Else
-                Task = New Threading.Thread(Sub() Retorno = m_comunicacao.EnviarEmpresa())
+                Task = New Threading.Tasks.Task(Sub() Retorno = m_comunicacao.EnviarEmpresa())
             End If
             Task.Start()
-            While Task.IsAlive
+            While Not Task.IsCompleted
                 Threading.Thread.Sleep(50)
                 Application.DoEvents()
             End While
+            Task.GetAwaiter().GetResult()
         Catch ex As System.ServiceModel.EndpointNotFoundException
             Retorno.Erro = True
             Retorno.MensagemErro = "Não foi possível conectar com o servidor online"
@@ -196,18 +199,19 @@ Public Class frmENVIAR
         End If
         HabilitaLinks(False)
         Try
-            Dim Task As Threading.Thread
+            Dim Task As Threading.Tasks.Task
             If Sessao.ReportarEventosOnline Then
                 Utils.CriarCanalComunicacaoOnline()
-                Task = New Threading.Thread(Sub() Retorno = Utils.ServicoOnline.EnviarFuncionariosMadisDimep(Sessao.NumeroEquipamento))
+                Task = New Threading.Tasks.Task(Sub() Retorno = Utils.ServicoOnline.EnviarFuncionariosMadisDimep(Sessao.NumeroEquipamento))
             Else
-                Task = New Threading.Thread(Sub() Retorno = m_comunicacao.EnviarFuncionarios())
+                Task = New Threading.Tasks.Task(Sub() Retorno = m_comunicacao.EnviarFuncionarios())
             End If
             Task.Start()
-            While Task.IsAlive
+            While Not Task.IsCompleted
                 Threading.Thread.Sleep(50)
                 Application.DoEvents()
             End While
+            Task.GetAwaiter().GetResult()
         Catch ex As System.ServiceModel.EndpointNotFoundException
             Retorno.Erro = True
             Retorno.MensagemErro = "Não foi possível conectar com o servidor online"
@@ -258,11 +262,23 @@ Public Class frmENVIAR
         ' Lets the panel paint before the save blocks the UI thread.
         Application.DoEvents()
 
-        SalvarDadosFuncionarioArquivoTxt(cboDRIVE.SelectedValue.ToString() & "\")
+        ' A failed save, such as a short line in fun_sai.txt or a drive removed meanwhile, is
+        ' logged and shown, and the drive panel stays open.
+        Dim salvou As Boolean = False
+        Try
+            SalvarDadosFuncionarioArquivoTxt(cboDRIVE.SelectedValue.ToString() & "\")
+            salvou = True
+        Catch ex As Exception
+            Utils.GravarErro(ex, Sessao.CaminhoAplicacao)
+        End Try
 
         pnlENVIANDO.Visible = False
         btnDRIVE_OK.Enabled = True
         lblENVIANDO.Text = "Enviando dados"
+        If Not salvou Then
+            MsgBox("Houve um erro ao salvar o arquivo de funcionários", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
         pnlSELECIONAR_DRIVE.Visible = False
         MsgBox("Arquivo de funcionários salvo com sucesso", MsgBoxStyle.Information)
 
@@ -306,7 +322,7 @@ Public Class frmENVIAR
 
                             ' Each line of fun_sai.txt is fixed-width: identifier in columns 0-19,
                             ' name in 24-73, PIS in 74-93 and card type in 95. A line shorter than
-                            ' 96 characters throws here, and nothing in this method catches it.
+                            ' 96 characters throws here, and btnDRIVE_OK_Click reports it.
                             num_identificacao = (lncadastro.Substring(0, 20).Trim())
                             nome_funcionario = (Utils.TirarAcentos(lncadastro.Substring(24, 50).Trim()))
                             funcionario_pis = (lncadastro.Substring(74, 20).Trim())

@@ -11,6 +11,10 @@ Public Class frmMANUTENCAO_BIOMETRIA
     ''' it before re-enabling the buttons.
     ''' </summary>
     Dim cancelou As Boolean
+    ''' <summary>
+    ''' How many templates the clock held at the last list, those the grid leaves out included.
+    ''' </summary>
+    Dim digitaisNoEquipamento As Integer
 
     Private WithEvents m_comunicacao As Galnelia.WatchComm.Comunicacao
     Private m_geral As Galnelia.WatchComm.Geral
@@ -62,29 +66,30 @@ Public Class frmMANUTENCAO_BIOMETRIA
 
         HabilitarBotoes(False)
         Try
-            Dim processoListar As Threading.Thread
+            Dim processoListar As Threading.Tasks.Task
             If Sessao.ReportarEventosOnline Then
                 Utils.CriarCanalComunicacaoOnline()
-                ' The worker only assigns retorno. It is read after the loop, once the thread has
+                ' The worker only assigns retorno. It is read after the loop, once the worker has
                 ' ended. The Catch blocks below handle exceptions raised on this thread, such as
-                ' from CriarCanalComunicacaoOnline.
-                processoListar = New Threading.Thread(Sub()
-                                                          retorno = Utils.ServicoOnline.ListarBiometriasMadisDimep(Sessao.NumeroEquipamento, lista)
-                                                      End Sub)
+                ' from CriarCanalComunicacaoOnline, and the worker's, thrown again after the loop.
+                processoListar = New Threading.Tasks.Task(Sub()
+                                                              retorno = Utils.ServicoOnline.ListarBiometriasMadisDimep(Sessao.NumeroEquipamento, lista)
+                                                          End Sub)
             Else
-                processoListar = New Threading.Thread(Sub()
-                                                          retorno = m_comunicacao.ListarBiometrias(lista)
-                                                      End Sub)
+                processoListar = New Threading.Tasks.Task(Sub()
+                                                              retorno = m_comunicacao.ListarBiometrias(lista)
+                                                          End Sub)
             End If
 
             processoListar.Start()
-            ' The UI thread polls here instead of calling Join. DoEvents lets the cancel button be
+            ' The UI thread polls here instead of calling Wait. DoEvents lets the cancel button be
             ' clicked, and lets the Me.Invoke in AtualizarStatusComunicacao complete while the
             ' worker waits on it.
-            While processoListar.IsAlive
+            While Not processoListar.IsCompleted
                 System.Threading.Thread.Sleep(50)
                 Application.DoEvents()
             End While
+            processoListar.GetAwaiter().GetResult()
 
         Catch ex1 As EndpointNotFoundException
             retorno.Erro = True
@@ -118,16 +123,20 @@ Public Class frmMANUTENCAO_BIOMETRIA
 
         Dim retorno As New RetornoComunicacao
 
+        ' Returns before disabling anything when no listed template is selected.
+        If dgvDIGITAIS_EQUIPAMENTO.SelectedRows.Count = 0 Then
+            Exit Sub
+        End If
+
         lblINFO.Text = "Apagando biometrias"
 
         HabilitarBotoes(False)
         Try
-            Dim processoApagar As Threading.Thread
+            Dim processoApagar As Threading.Tasks.Task
 
-            ' With zero rows both counts are 0, so the delete-all branch runs. The grid lists only
-            ' templates whose PIS matches an employee, so selecting every visible row also takes
-            ' the 'Apaga todas' path and removes templates that were never listed.
-            If dgvDIGITAIS_EQUIPAMENTO.SelectedRows.Count <> dgvDIGITAIS_EQUIPAMENTO.Rows.Count Then
+            ' The grid lists only templates whose PIS matches an employee, so the delete-all
+            ' branch runs only when every template the clock held at the last list is selected.
+            If dgvDIGITAIS_EQUIPAMENTO.SelectedRows.Count <> digitaisNoEquipamento Then
                 'Não apaga todas
                 For Each linha As DataGridViewRow In dgvDIGITAIS_EQUIPAMENTO.SelectedRows
                     listaDeCodigos.Add(linha.Cells("template_codigo").Value.ToString)
@@ -135,33 +144,34 @@ Public Class frmMANUTENCAO_BIOMETRIA
 
                 If Sessao.ReportarEventosOnline Then
                     Utils.CriarCanalComunicacaoOnline()
-                    processoApagar = New Threading.Thread(Sub()
-                                                              retorno = Utils.ServicoOnline.ApagarDigitaisMadisDimep(Sessao.NumeroEquipamento, listaDeCodigos)
-                                                          End Sub)
+                    processoApagar = New Threading.Tasks.Task(Sub()
+                                                                  retorno = Utils.ServicoOnline.ApagarDigitaisMadisDimep(Sessao.NumeroEquipamento, listaDeCodigos)
+                                                              End Sub)
                 Else
-                    processoApagar = New Threading.Thread(Sub()
-                                                              retorno = m_comunicacao.ApagarDigitais(listaDeCodigos)
-                                                          End Sub)
+                    processoApagar = New Threading.Tasks.Task(Sub()
+                                                                  retorno = m_comunicacao.ApagarDigitais(listaDeCodigos)
+                                                              End Sub)
                 End If
             Else
                 'Apaga todas
                 If Sessao.ReportarEventosOnline Then
                     Utils.CriarCanalComunicacaoOnline()
-                    processoApagar = New Threading.Thread(Sub()
-                                                              retorno = Utils.ServicoOnline.ApagarDigitaisMadisDimep(Sessao.NumeroEquipamento)
-                                                          End Sub)
+                    processoApagar = New Threading.Tasks.Task(Sub()
+                                                                  retorno = Utils.ServicoOnline.ApagarDigitaisMadisDimep(Sessao.NumeroEquipamento)
+                                                              End Sub)
                 Else
-                    processoApagar = New Threading.Thread(Sub()
-                                                              retorno = m_comunicacao.ApagarDigitais()
-                                                          End Sub)
+                    processoApagar = New Threading.Tasks.Task(Sub()
+                                                                  retorno = m_comunicacao.ApagarDigitais()
+                                                              End Sub)
                 End If
             End If
 
             processoApagar.Start()
-            While processoApagar.IsAlive
+            While Not processoApagar.IsCompleted
                 System.Threading.Thread.Sleep(50)
                 Application.DoEvents()
             End While
+            processoApagar.GetAwaiter().GetResult()
 
         Catch ex1 As EndpointNotFoundException
             retorno.Erro = True
@@ -231,23 +241,26 @@ Public Class frmMANUTENCAO_BIOMETRIA
             End If
         Next
 
-        If Not interrompido Then
-            m_funcionariosDigitais.SalvaDigital(listaBiometriasRecebidas)
+        ' The buttons come back even when saving or the refresh throws.
+        Try
+            If Not interrompido Then
+                m_funcionariosDigitais.SalvaDigital(listaBiometriasRecebidas)
 
-            ' The message is skipped if the cancel came during SalvaDigital.
-            If listaFuncionariosNaoCadastrados.Count > 0 And Not cancelou Then
-                MostrarMensagemFuncionariosNaoCadastrados(listaFuncionariosNaoCadastrados)
+                ' The message is skipped if the cancel came during SalvaDigital.
+                If listaFuncionariosNaoCadastrados.Count > 0 And Not cancelou Then
+                    MostrarMensagemFuncionariosNaoCadastrados(listaFuncionariosNaoCadastrados)
+                End If
+
+                Me.AtualizaGridSistema()
             End If
 
-            Me.AtualizaGridSistema()
-        End If
-
-        ' cancelou is still set here because HabilitarBotoes(True), which clears it, runs after.
-        If cancelou Then
-            MsgBox("Processo cancelado", MsgBoxStyle.Exclamation)
-        End If
-
-        HabilitarBotoes(True)
+            ' cancelou is still set here because HabilitarBotoes(True), which clears it, runs after.
+            If cancelou Then
+                MsgBox("Processo cancelado", MsgBoxStyle.Exclamation)
+            End If
+        Finally
+            HabilitarBotoes(True)
+        End Try
     End Sub
 
     Private Sub MostrarMensagemFuncionariosNaoCadastrados(listaFuncionariosNaoCadastrados As List(Of String))
@@ -299,23 +312,24 @@ Public Class frmMANUTENCAO_BIOMETRIA
                 listaBiometrias.Add(bio)
             Next
 
-            Dim processoEnviar As Threading.Thread
+            Dim processoEnviar As Threading.Tasks.Task
             If Sessao.ReportarEventosOnline Then
                 Utils.CriarCanalComunicacaoOnline()
-                processoEnviar = New Threading.Thread(Sub()
-                                                          retorno = Utils.ServicoOnline.EnviarDigitaisMadisDimep(Sessao.NumeroEquipamento, listaBiometrias)
-                                                      End Sub)
+                processoEnviar = New Threading.Tasks.Task(Sub()
+                                                              retorno = Utils.ServicoOnline.EnviarDigitaisMadisDimep(Sessao.NumeroEquipamento, listaBiometrias)
+                                                          End Sub)
             Else
-                processoEnviar = New Threading.Thread(Sub()
-                                                          retorno = m_comunicacao.EnviarDigitais(listaBiometrias)
-                                                      End Sub)
+                processoEnviar = New Threading.Tasks.Task(Sub()
+                                                              retorno = m_comunicacao.EnviarDigitais(listaBiometrias)
+                                                          End Sub)
             End If
 
             processoEnviar.Start()
-            While processoEnviar.IsAlive
+            While Not processoEnviar.IsCompleted
                 System.Threading.Thread.Sleep(100)
                 Application.DoEvents()
             End While
+            processoEnviar.GetAwaiter().GetResult()
 
         Catch ex1 As EndpointNotFoundException
             retorno.Erro = True
@@ -440,6 +454,7 @@ Public Class frmMANUTENCAO_BIOMETRIA
         table.Columns.Add("sensor", GetType(String))
         table.Columns.Add("template", GetType(String))
         table.Columns.Add("template_codigo", GetType(String))
+        digitaisNoEquipamento = listaBiometrias.Count
 
         For Each itemBiometria As Biometria In listaBiometrias
 
@@ -505,29 +520,32 @@ Public Class frmMANUTENCAO_BIOMETRIA
 
         ' This deletes every funcionarios_digitais row of the employee, not only the selected
         ' template. If two selected rows share an employee, the delete simply repeats. Cancel is
-        ' checked after a row is fully processed, so rows already handled stay deleted.
-        Dim conn = New BancoDeDados().RetornarConexao
-        For Each linha As DataGridViewRow In dgvDIGITAIS_SISTEMA.SelectedRows
-            Dim funcionario_id = CInt(linha.Cells("funcionario_id").Value)
+        ' checked after a row is fully processed, so rows already handled stay deleted. The
+        ' buttons come back even when the database throws.
+        Try
+            Dim conn = New BancoDeDados().RetornarConexao
+            For Each linha As DataGridViewRow In dgvDIGITAIS_SISTEMA.SelectedRows
+                Dim funcionario_id = CInt(linha.Cells("funcionario_id").Value)
 
-            m_funcionariosDigitais.ApagarBiometriasIntegracao(funcionario_id)
+                m_funcionariosDigitais.ApagarBiometriasIntegracao(funcionario_id)
 
-            conn.Inicia_Delete("funcionarios_digitais")
-            conn.Insere_Where("funcionario_id", funcionario_id, TiposCampos.Numero)
-            conn.Atualiza()
+                conn.Inicia_Delete("funcionarios_digitais")
+                conn.Insere_Where("funcionario_id", funcionario_id, TiposCampos.Numero)
+                conn.Atualiza()
 
-            If cancelou Then Exit For
-            Application.DoEvents()
-        Next
+                If cancelou Then Exit For
+                Application.DoEvents()
+            Next
 
-        ' Refreshed even after a cancel, because some rows may already be deleted.
-        Me.AtualizaGridSistema()
+            ' Refreshed even after a cancel, because some rows may already be deleted.
+            Me.AtualizaGridSistema()
 
-        If cancelou Then
-            MsgBox("Processo cancelado", MsgBoxStyle.Exclamation)
-        End If
-
-        HabilitarBotoes(True)
+            If cancelou Then
+                MsgBox("Processo cancelado", MsgBoxStyle.Exclamation)
+            End If
+        Finally
+            HabilitarBotoes(True)
+        End Try
     End Sub
 
     ''' <summary>

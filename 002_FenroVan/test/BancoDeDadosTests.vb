@@ -153,6 +153,23 @@ Public Class BancoDeDadosTests
 
         Assert.Equal({"4" & "777".PadLeft(20, "0"c) & "3200000000'1".PadLeft(12, "0"c) & "0", "5" & "55".PadLeft(20, "0"c) & "32000000003".PadLeft(12, "0"c) & "0"},
                      File.ReadAllLines(drive & "credenc.txt", Encoding.Default).Skip(2))
+
+        ' A short line: Salvar reports the failed save, and its button and the drive panel are back.
+        File.AppendAllText(m_pasta & "fun_sai.txt", "9" & vbCrLf, Encoding.Default)
+        Using mensagens As New Mensagens(), tela As New frmENVIAR()
+            tela.Show()
+            Dim drives As New DataTable
+            drives.Columns.Add("caminho", GetType(String))
+            drives.Rows.Add(drive.TrimEnd(Path.DirectorySeparatorChar))
+            tela.cboDRIVE.DataSource = drives
+            tela.cboDRIVE.ValueMember = "caminho"
+
+            Chamar(tela, "btnDRIVE_OK_Click")
+
+            Assert.Equal({"Houve um erro ao salvar o arquivo de funcionários"}, mensagens.Textos)
+            Assert.True(tela.btnDRIVE_OK.Enabled)
+            Assert.False(tela.pnlENVIANDO.Visible)
+        End Using
     End Sub
 
 End Class

@@ -34,11 +34,14 @@ registro;2026-01-06 08:01;31000000001
         Configurar(modelo)
     End Sub
 
-    ''' <summary>The settings file as frmCONFIG.SalvarConfigs writes it, with its default values.</summary>
-    Private Sub Configurar(Optional modelo As Integer = 0)
+    ''' <summary>
+    ''' The settings file as frmCONFIG.SalvarConfigs writes it, with its default values, at the clock's
+    ''' port unless another is given.
+    ''' </summary>
+    Private Sub Configurar(Optional modelo As Integer = 0, Optional porta As Integer = 0)
         File.WriteAllLines(m_pasta & "configuracoes" & Sessao.NumeroEquipamento & ".txt",
                            {"127.0.0.1", "", "", "0", "0", "False", "0", "0", "False", "0", "0", "0", "False", "0", "", modelo.ToString(),
-                            "False", "", "", "", "", "", m_relogio.Porta.ToString(), "2", ""}, Encoding.Default)
+                            "False", "", "", "", "", "", If(porta = 0, m_relogio.Porta, porta).ToString(), "2", ""}, Encoding.Default)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -186,27 +189,28 @@ registro;2026-01-06 08:01;31000000001
         Assert.Equal(ponteiro, m_relogio.Ponteiro)
     End Sub
 
+    ''' <summary>
+    ''' Each equipment is asked at its own settings' clock: 2's settings name a port where no clock
+    ''' listens, and 3, like the session's equipment 0 in bob mode, has none.
+    ''' </summary>
     <Fact>
     Public Sub BobinaEscreveUmaLinhaPorRelogio()
         Ligar(maisSemente:="bobina;1")
-        ' The screen reads the settings of the session's equipment, none in bob mode; each has its own.
-        For Each numero As Integer In {2, 0}
-            Sessao.NumeroEquipamento = numero
-            Configurar()
-        Next
-        Utils.ListaEquipamentosBobina.AddRange({1, 2})
+        Dim semRelogio As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        semRelogio.Start()
+        Dim porta As Integer = CType(semRelogio.LocalEndpoint, Net.IPEndPoint).Port
+        semRelogio.Stop()
+        Sessao.NumeroEquipamento = 2
+        Configurar(porta:=porta)
+        Sessao.NumeroEquipamento = 0
+        Utils.ListaEquipamentosBobina.AddRange({1, 2, 3})
 
         Using tela As New frmBOBINA()
             Chamar(tela, "VerificaStatusBobina")
         End Using
-        m_relogio.Parar()
-        Using tela As New frmBOBINA()
-            Chamar(tela, "VerificaStatusBobina")
-        End Using
 
-        Dim semConexao As String = String.Format("Não foi possível conectar ao equipamento (IP 127.0.0.1, porta {0})", m_relogio.Porta)
-        Assert.Equal({"1|Pouco papel na bobina", "2|Pouco papel na bobina", "1|" & semConexao, "2|" & semConexao},
-                     File.ReadAllLines(m_pasta & "status_bobina.txt", Encoding.Default))
+        Assert.Equal({"1|Pouco papel na bobina", String.Format("2|Não foi possível conectar ao equipamento (IP 127.0.0.1, porta {0})", porta),
+                      "3|Arquivo de configurações não encontrado"}, File.ReadAllLines(m_pasta & "status_bobina.txt", Encoding.Default))
     End Sub
 
     <Fact>
@@ -355,6 +359,32 @@ registro;2026-01-06 08:01;31000000001
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Apagar deletes listed templates that are selected only: none before a list, and with every
+    ''' listed row selected, not the clock's template of a PIS that no employee has.
+    ''' </summary>
+    <Fact>
+    Public Sub ApagarNoRelogioSoApagaAsDigitaisListadasESelecionadas()
+        Ligar()
+        Dim conexao As IDBConnection = LimparBanco()
+        conexao.Inicia_Insert("funcionarios")
+        conexao.Insere_Campo("nome", "RELOGIO 31000000001", TiposCampos.STRING)
+        conexao.Insere_Campo("n_pis", "31000000001", TiposCampos.STRING)
+        conexao.Atualiza()
+
+        Using mensagens As New Mensagens(), tela As New frmMANUTENCAO_BIOMETRIA()
+            tela.Show()
+            Chamar(tela, "btnAPAGAR_Click")
+            Assert.Equal({"31000000001", "31000000002"}, m_relogio.Digitais.Keys)
+
+            Chamar(tela, "btnLISTAR_Click")
+            Chamar(tela, "btnMARCAR_EQUIP_Click")
+            Chamar(tela, "btnAPAGAR_Click")
+            Assert.Empty(mensagens.Textos)
+        End Using
+        Assert.Equal({"31000000002"}, m_relogio.Digitais.Keys)
+    End Sub
+
     <Fact>
     Public Sub CancelarParaALista()
         Ligar()
@@ -397,6 +427,8 @@ registro;2026-01-06 08:01;31000000001
             Else
                 tela.Show()
             End If
+            ' A listed template, selected, for Apagar.
+            If TypeOf tela Is frmMANUTENCAO_BIOMETRIA Then SelecionarDigitalListada(CType(tela, frmMANUTENCAO_BIOMETRIA), "SG31000000001")
 
             Chamar(tela, botao)
 

@@ -85,6 +85,47 @@ Public Class OnlineTests
     End Sub
 
     ''' <summary>
+    ''' A server that takes each connection and drops it: the call fails on the screen's worker thread,
+    ''' and the screen shows its error and logs the cause.
+    ''' </summary>
+    <Theory>
+    <InlineData("frmENVIAR", "lnkDATA_HORA_LinkClicked", "Houve um erro ao enviar data e hora para o equipamento")>
+    <InlineData("frmENVIAR", "lnkEMPRESA_LinkClicked", "Houve um erro ao enviar empresa para o equipamento")>
+    <InlineData("frmENVIAR", "lnkFUNCIONARIOS_LinkClicked", "Houve um erro ao enviar funcionários para o equipamento")>
+    <InlineData("frmMANUTENCAO_BIOMETRIA", "btnLISTAR_Click", "Houve um erro ao listar digitais do equipamento")>
+    <InlineData("frmMANUTENCAO_BIOMETRIA", "btnAPAGAR_Click", "Houve um erro ao apagar digitais do equipamento")>
+    <InlineData("frmMANUTENCAO_BIOMETRIA", "btnENVIAR_Click", "Houve um erro ao enviar digitais para o equipamento")>
+    Public Sub ServidorQueDerrubaAChamadaATelaMostraOErro(tela As String, manipulador As String, mensagem As String)
+        Ligar(False)
+        Dim ouvinte As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, New Uri(ConfigurationManager.AppSettings("EnderecoServidorOnline")).Port)
+        ouvinte.Start()
+        Dim derrubar As New Threading.Thread(Sub()
+                                                 Try
+                                                     Do
+                                                         ouvinte.AcceptTcpClient().Close()
+                                                     Loop
+                                                 Catch ex As Net.Sockets.SocketException
+                                                 End Try
+                                             End Sub) With {.IsBackground = True}
+        derrubar.Start()
+
+        Try
+            Using mensagens As New Mensagens(), formulario As Form = CType(Activator.CreateInstance(GetType(frmCONFIG).Assembly.GetType("FenroVan." & tela)), Form)
+                formulario.Show()
+                ' A listed template, selected, for Apagar.
+                If TypeOf formulario Is frmMANUTENCAO_BIOMETRIA Then SelecionarDigitalListada(CType(formulario, frmMANUTENCAO_BIOMETRIA), "SG12345678901")
+
+                Chamar(formulario, manipulador)
+
+                Assert.Equal(mensagem, mensagens.Textos.Last())
+            End Using
+        Finally
+            ouvinte.Stop()
+        End Try
+        Assert.True(File.Exists(m_pasta & "erros.txt"))
+    End Sub
+
+    ''' <summary>
     ''' The server as it is built and started, OnlineServer.exe in a process of its own with its own
     ''' config, sends the employees of fun_sai.txt (their identifiers go to the database there).
     ''' </summary>

@@ -55,6 +55,15 @@ Public Module Telas
         Return alvo.GetType().GetField(nome, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(alvo)
     End Function
 
+    ''' <summary>The biometrics screen's clock grid as a list leaves it, with one template code, selected.</summary>
+    Public Sub SelecionarDigitalListada(tela As frmMANUTENCAO_BIOMETRIA, codigo As String)
+        Dim listadas As New DataTable
+        listadas.Columns.Add("template_codigo")
+        listadas.Rows.Add(codigo)
+        tela.dgvDIGITAIS_EQUIPAMENTO.DataSource = listadas
+        tela.dgvDIGITAIS_EQUIPAMENTO.Rows(0).Selected = True
+    End Sub
+
 End Module
 
 ''' <summary>
