@@ -477,9 +477,20 @@ Partial Public Class frmCONFIG
         End If
         ' The button is disabled during the write so a second click cannot start a second save.
         btnDRIVE_OK.Enabled = False
-        ' A backslash is appended so the drive value becomes a root directory path.
-        SalvarDadosConfiguracoesArquivoTxt(cboDRIVE.SelectedValue.ToString & "\", _estruturaConfiguracoes)
+        ' A backslash is appended so the drive value becomes a root directory path. A failed save,
+        ' such as a drive removed meanwhile, is logged and shown, and the drive panel stays open.
+        Dim salvou As Boolean = False
+        Try
+            SalvarDadosConfiguracoesArquivoTxt(cboDRIVE.SelectedValue.ToString & "\", _estruturaConfiguracoes)
+            salvou = True
+        Catch ex As Exception
+            Utils.GravarErro(ex, Sessao.CaminhoAplicacao)
+        End Try
         btnDRIVE_OK.Enabled = True
+        If Not salvou Then
+            MsgBox("Houve um erro ao salvar o arquivo de configurações", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
         pnlSELECIONAR_DRIVE.Visible = False
         MsgBox("Arquivo de configurações salvo com sucesso", MsgBoxStyle.Information)
 

@@ -103,7 +103,6 @@ Public Class InicioConfiguracoesTests
     Public Sub EnviarParaOPenDriveGravaAsConfiguracoesDoRelogio()
         Dim pasta As String = PrepararSessao(1)
         Dim penDrive As String = pasta & "pen"
-        Directory.CreateDirectory(penDrive)
 
         Using mensagens As New Mensagens(), tela As New frmCONFIG()
             tela.Show()
@@ -119,9 +118,13 @@ Public Class InicioConfiguracoesTests
             drives.Rows.Add(penDrive)
             tela.cboDRIVE.DataSource = drives
             tela.cboDRIVE.ValueMember = "caminho"
+            ' Before the drive is there the save fails, and the button is back for another try.
+            Chamar(tela, "btnDRIVE_OK_Click")
+            Assert.True(tela.btnDRIVE_OK.Enabled)
+            Directory.CreateDirectory(penDrive)
             Chamar(tela, "btnDRIVE_OK_Click")
 
-            Assert.Equal({"Arquivo de configurações salvo com sucesso"}, mensagens.Textos)
+            Assert.Equal({"Houve um erro ao salvar o arquivo de configurações", "Arquivo de configurações salvo com sucesso"}, mensagens.Textos)
         End Using
         ' Without summer time the clock gets 1 Jan 2000 for both dates; then advance and cut.
         Assert.Equal({"01/01/2000", "01/01/2000", "2", "0"}, File.ReadAllLines(Path.Combine(penDrive, "config.txt")).Take(4))
