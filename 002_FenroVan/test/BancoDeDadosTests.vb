@@ -158,11 +158,7 @@ Public Class BancoDeDadosTests
         File.AppendAllText(m_pasta & "fun_sai.txt", "9" & vbCrLf, Encoding.Default)
         Using mensagens As New Mensagens(), tela As New frmENVIAR()
             tela.Show()
-            Dim drives As New DataTable
-            drives.Columns.Add("caminho", GetType(String))
-            drives.Rows.Add(drive.TrimEnd(Path.DirectorySeparatorChar))
-            tela.cboDRIVE.DataSource = drives
-            tela.cboDRIVE.ValueMember = "caminho"
+            OferecerDrive(tela.cboDRIVE, drive.TrimEnd(Path.DirectorySeparatorChar))
 
             Chamar(tela, "btnDRIVE_OK_Click")
 

@@ -113,11 +113,7 @@ Public Class InicioConfiguracoesTests
             Chamar(tela, "btnENVIAR_Click")
             Assert.True(tela.pnlSELECIONAR_DRIVE.Visible)
 
-            Dim drives As New DataTable
-            drives.Columns.Add("caminho", GetType(String))
-            drives.Rows.Add(penDrive)
-            tela.cboDRIVE.DataSource = drives
-            tela.cboDRIVE.ValueMember = "caminho"
+            OferecerDrive(tela.cboDRIVE, penDrive)
             ' Before the drive is there the save fails, and the button is back for another try.
             Chamar(tela, "btnDRIVE_OK_Click")
             Assert.True(tela.btnDRIVE_OK.Enabled)

@@ -55,6 +55,15 @@ Public Module Telas
         Return alvo.GetType().GetField(nome, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(alvo)
     End Function
 
+    ''' <summary>A screen's drive list holding that one folder, as EncherComboDrives lists a drive.</summary>
+    Public Sub OferecerDrive(combo As ComboBox, caminho As String)
+        Dim drives As New DataTable
+        drives.Columns.Add("caminho", GetType(String))
+        drives.Rows.Add(caminho)
+        combo.DataSource = drives
+        combo.ValueMember = "caminho"
+    End Sub
+
     ''' <summary>The biometrics screen's clock grid as a list leaves it, with one template code, selected.</summary>
     Public Sub SelecionarDigitalListada(tela As frmMANUTENCAO_BIOMETRIA, codigo As String)
         Dim listadas As New DataTable
