@@ -33,7 +33,7 @@ namespace Selnenia.Device.FaceLock {
         public MessageParser communicate(MessageBuilder request, uint response_type) {
             // All request/response calls go through the shared util object acting as a synchronous
             // transaction. The reply is expected to carry response_type.
-            return ((SynchronousTransaction) util_).communicate(transport_, request, response_type);
+            return util_.communicate(transport_, request, response_type);
         }
 
         /// <summary>
@@ -236,7 +236,7 @@ namespace Selnenia.Device.FaceLock {
             request.type = DeleteUserRequest;
             request.writer.Write(user.id);
             request.writer.Write(user.version);
-            var response = communicate(request, DeleteUserResponse);
+            communicate(request, DeleteUserResponse);
         }
 
         // FACES
@@ -321,7 +321,7 @@ namespace Selnenia.Device.FaceLock {
             request.type = DeleteFaceRequest;
             request.writer.Write(face.id);
             request.writer.Write(face.version);
-            var response = communicate(request, DeleteFaceResponse);
+            communicate(request, DeleteFaceResponse);
         }
 
         // ACTIONS
@@ -441,8 +441,8 @@ namespace Selnenia.Device.FaceLock {
         public VerificationLog[] get_verification_logs (Int64 start, Int64 end) {
             var request = new MessageBuilder();
             request.type = VerificationLogRequest;
-            request.writer.Write((Int64) start);
-            request.writer.Write((Int64) end);
+            request.writer.Write(start);
+            request.writer.Write(end);
 
             var response = communicate(request, VerificationLogResponse);
             var reader = response.reader;
@@ -470,9 +470,9 @@ namespace Selnenia.Device.FaceLock {
         public void delete_verification_logs(Int64 start, Int64 end) {
             var request = new MessageBuilder();
             request.type = DeleteVerificationLogRequest;
-            request.writer.Write((Int64) start);
-            request.writer.Write((Int64) end);
-            var response = communicate(request, DeleteVerificationLogResponse);
+            request.writer.Write(start);
+            request.writer.Write(end);
+            communicate(request, DeleteVerificationLogResponse);
         }
 
         /// <summary>
@@ -492,7 +492,7 @@ namespace Selnenia.Device.FaceLock {
             var request = new MessageBuilder();
             request.type = DeletePhotoLogRequest;
             request.writer.Write(id);
-            var response = communicate(request, DeletePhotoLogResponse);
+            communicate(request, DeletePhotoLogResponse);
         }
 
         public void get_system_log_range(out Int64 start, out Int64 end) {
@@ -508,8 +508,8 @@ namespace Selnenia.Device.FaceLock {
         public SystemLog[] get_system_logs (Int64 start, Int64 end) {
             var request = new MessageBuilder();
             request.type = SystemLogRequest;
-            request.writer.Write((Int64) start);
-            request.writer.Write((Int64) end);
+            request.writer.Write(start);
+            request.writer.Write(end);
 
             var response = communicate(request, SystemLogResponse);
             var reader = response.reader;
@@ -532,9 +532,9 @@ namespace Selnenia.Device.FaceLock {
         public void delete_system_logs(Int64 start, Int64 end) {
             var request = new MessageBuilder();
             request.type = DeleteSystemLogRequest;
-            request.writer.Write((Int64) start);
-            request.writer.Write((Int64) end);
-            var response = communicate(request, DeleteSystemLogResponse);
+            request.writer.Write(start);
+            request.writer.Write(end);
+            communicate(request, DeleteSystemLogResponse);
         }
 
         // SETTINGS
@@ -575,14 +575,14 @@ namespace Selnenia.Device.FaceLock {
             var request = new MessageBuilder();
             request.type = SetMasterPinRequest;
             SerializeUtil.sm_write_utf16(request.writer, pin);
-            var response = communicate(request, SetMasterPinResponse);
+            communicate(request, SetMasterPinResponse);
         }
 
         public void set_allow_shutdown(bool allow) {
             var request = new MessageBuilder();
             request.type = SetAllowShutdownRequest;
             request.writer.Write((Byte) (allow ? 1 : 0));
-            var response = communicate(request, SetAllowShutdownResponse);
+            communicate(request, SetAllowShutdownResponse);
         }
 
         /// <summary>
@@ -604,7 +604,7 @@ namespace Selnenia.Device.FaceLock {
             var request = new MessageBuilder();
             request.type = SetSyncPeriodRequest;
             request.writer.Write(seconds);
-            var response = communicate(request, SetSyncPeriodResponse);
+            communicate(request, SetSyncPeriodResponse);
         }
 
         public float? get_voltage () {
@@ -619,7 +619,7 @@ namespace Selnenia.Device.FaceLock {
             // Voltage arrives as a signed 32-bit fixed-point value with 8 fractional bits, so
             // dividing by 256 gives volts; for example 3200 becomes 12.5. A leading zero byte
             // means the device reported no reading, and null is returned.
-            return (float) reader.ReadInt32() / 256.0f;
+            return reader.ReadInt32() / 256.0f;
         }
 
         //=====================================================================
