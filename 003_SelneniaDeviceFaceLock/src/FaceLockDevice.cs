@@ -148,31 +148,31 @@ namespace Selnenia.Device.FaceLock {
             else res.pin = null;
         }
 
-        static void write_user_info (BinaryWriter writer, UserInfo o) {
-            SerializeUtil.sm_write_utf16(writer, o.name);
+        static void write_user_info (BinaryWriter writer, UserInfo user) {
+            SerializeUtil.sm_write_utf16(writer, user.name);
 
-            if (o.valid_from != null) {
+            if (user.valid_from != null) {
                 writer.Write((byte) 1);
-                SerializeUtil.sm_write_time32(writer, o.valid_from.Value);
+                SerializeUtil.sm_write_time32(writer, user.valid_from.Value);
             } else writer.Write((byte) 0);
 
-            if (o.valid_until != null) {
+            if (user.valid_until != null) {
                 writer.Write((byte) 1);
-                SerializeUtil.sm_write_time32(writer, o.valid_until.Value);
+                SerializeUtil.sm_write_time32(writer, user.valid_until.Value);
             } else writer.Write((byte) 0);
 
-            if (o.card_id != null) {
+            if (user.card_id != null) {
                 writer.Write((byte) 1);
-                writer.Write(o.card_id.Value);
+                writer.Write(user.card_id.Value);
             } else writer.Write((byte) 0);
 
             // An empty PIN is sent the same way as null, as an absent field. Reading it back
             // therefore returns null, not an empty string.
-            if (string.IsNullOrEmpty(o.pin)) {
+            if (string.IsNullOrEmpty(user.pin)) {
                 writer.Write((byte) 0);
             } else {
                 writer.Write((byte) 1);
-                SerializeUtil.sm_write_utf8(writer, o.pin);
+                SerializeUtil.sm_write_utf8(writer, user.pin);
             }
         }
 
@@ -450,19 +450,19 @@ namespace Selnenia.Device.FaceLock {
 
             var data = new VerificationLog[count];
             for (var i = 0; i < data.Length; i++) {
-                var o = new VerificationLog();
-                o.id = reader.ReadInt64();
-                o.time = SerializeUtil.sm_read_time32(reader);
+                var log = new VerificationLog();
+                log.id = reader.ReadInt64();
+                log.time = SerializeUtil.sm_read_time32(reader);
 
                 if (reader.ReadByte() != 0)
-                    o.user = reader.ReadInt32();
-                else o.user = null;
+                    log.user = reader.ReadInt32();
+                else log.user = null;
 
                 // The status is cast from the raw int without checking. Values unknown to
                 // VerificationStatus still produce an enum value that matches no named member.
-                o.status = (VerificationStatus) reader.ReadInt32();
-                o.has_photo = reader.ReadByte() != 0;
-                data[i] = o;
+                log.status = (VerificationStatus) reader.ReadInt32();
+                log.has_photo = reader.ReadByte() != 0;
+                data[i] = log;
             }
             return data;
         }
@@ -517,14 +517,14 @@ namespace Selnenia.Device.FaceLock {
 
             var data = new SystemLog[count];
             for (var i = 0; i < data.Length; i++) {
-                var o = new SystemLog();
-                o.id = reader.ReadInt64();
-                o.time = SerializeUtil.sm_read_time32(reader);
+                var log = new SystemLog();
+                log.id = reader.ReadInt64();
+                log.time = SerializeUtil.sm_read_time32(reader);
                 // As with verification logs, the type is cast without validation. The meaning of
                 // param1 depends on the type.
-                o.type = (SystemLogType) reader.ReadInt32();
-                o.param1 = reader.ReadInt64();
-                data[i] = o;
+                log.type = (SystemLogType) reader.ReadInt32();
+                log.param1 = reader.ReadInt64();
+                data[i] = log;
             }
             return data;
         }
