@@ -100,7 +100,7 @@ namespace Ponto4DLL
             // m_ConnectionPoint then stays null and the list is not created, so the next
             // subscription retries Init.
             m_ConnectionPointContainer.FindConnectionPoint(ref guid, out connectionPoint);
-            m_ConnectionPoint = (IConnectionPoint)(object)connectionPoint;
+            m_ConnectionPoint = connectionPoint;
             // A new list is made each time a connection point is found. The list is nulled
             // together with the connection point, so the two are null or non-null together.
             m_aEventSinkHelpers = new ArrayList();
@@ -131,10 +131,10 @@ namespace Ponto4DLL
                 // Advise runs before the sink is recorded, so if it throws, the list is unchanged
                 // and no cookie is left to unadvise. A call that arrives before the delegate below
                 // is set finds it null and is ignored.
-                m_ConnectionPoint.Advise((object)sinkHelper, out pdwCookie);
+                m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                 sinkHelper.m_dwCookie = pdwCookie;
                 sinkHelper.m_IncrementaProgressoConfiguracoesDelegate = handler;
-                m_aEventSinkHelpers.Add((object)sinkHelper);
+                m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
@@ -167,7 +167,7 @@ namespace Ponto4DLL
                             // sink is removed, so a handler added twice needs two removals. A sink
                             // that carries only the other event's delegate has null here and is
                             // skipped.
-                            if (sinkHelper.m_IncrementaProgressoConfiguracoesDelegate != null && sinkHelper.m_IncrementaProgressoConfiguracoesDelegate.Equals((object)handler))
+                            if (sinkHelper.m_IncrementaProgressoConfiguracoesDelegate != null && sinkHelper.m_IncrementaProgressoConfiguracoesDelegate.Equals(handler))
                             {
                                 // The sink leaves the list before Unadvise, so if Unadvise throws,
                                 // the list no longer holds it.
@@ -185,7 +185,7 @@ namespace Ponto4DLL
                                 // The last sink is gone. Release this provider's reference to the
                                 // connection point and null both fields, so the next add_ call
                                 // runs Init again instead of calling Advise on a released object.
-                                Marshal.ReleaseComObject((object)m_ConnectionPoint);
+                                Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
                                 m_aEventSinkHelpers = null;
                                 break;
@@ -224,10 +224,10 @@ namespace Ponto4DLL
                 }
                 sinkHelper = new __Ponto4WebEnvioConfiguracoes_SinkHelper();
                 pdwCookie = 0;
-                m_ConnectionPoint.Advise((object)sinkHelper, out pdwCookie);
+                m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                 sinkHelper.m_dwCookie = pdwCookie;
                 sinkHelper.m_PreparaProgressoConfiguracoesDelegate = handler;
-                m_aEventSinkHelpers.Add((object)sinkHelper);
+                m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
@@ -253,7 +253,7 @@ namespace Ponto4DLL
                         while (true)
                         {
                             __Ponto4WebEnvioConfiguracoes_SinkHelper sinkHelper = (__Ponto4WebEnvioConfiguracoes_SinkHelper)m_aEventSinkHelpers[index];
-                            if (sinkHelper.m_PreparaProgressoConfiguracoesDelegate != null && sinkHelper.m_PreparaProgressoConfiguracoesDelegate.Equals((object)handler))
+                            if (sinkHelper.m_PreparaProgressoConfiguracoesDelegate != null && sinkHelper.m_PreparaProgressoConfiguracoesDelegate.Equals(handler))
                             {
                                 m_aEventSinkHelpers.RemoveAt(index);
                                 m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -261,7 +261,7 @@ namespace Ponto4DLL
                                 {
                                     break;
                                 }
-                                Marshal.ReleaseComObject((object)m_ConnectionPoint);
+                                Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
                                 m_aEventSinkHelpers = null;
                                 break;
@@ -297,7 +297,7 @@ namespace Ponto4DLL
             Finalize();
             // After the explicit cleanup call, this keeps the garbage collector from also running
             // the finalizer for this object.
-            GC.SuppressFinalize((object)this);
+            GC.SuppressFinalize(this);
         }
     }
 
@@ -377,7 +377,7 @@ namespace Ponto4DLL
             guidBytes[15] = 23;
             guid = new Guid(guidBytes);
             m_ConnectionPointContainer.FindConnectionPoint(ref guid, out connectionPoint);
-            m_ConnectionPoint = (IConnectionPoint)(object)connectionPoint;
+            m_ConnectionPoint = connectionPoint;
             m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -397,10 +397,10 @@ namespace Ponto4DLL
                 pdwCookie = 0;
                 // Advise comes before the sink is recorded, so a failed Advise leaves the list
                 // untouched.
-                m_ConnectionPoint.Advise((object)sinkHelper, out pdwCookie);
+                m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                 sinkHelper.m_dwCookie = pdwCookie;
                 sinkHelper.m_IncrementaProgressoEmpresaDelegate = handler;
-                m_aEventSinkHelpers.Add((object)sinkHelper);
+                m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
@@ -428,7 +428,7 @@ namespace Ponto4DLL
                             __Ponto4WebEnvioEmpresas_SinkHelper sinkHelper = (__Ponto4WebEnvioEmpresas_SinkHelper)m_aEventSinkHelpers[index];
                             // Only the first sink with an equal delegate is removed. A handler
                             // that was never added leaves everything unchanged.
-                            if (sinkHelper.m_IncrementaProgressoEmpresaDelegate != null && sinkHelper.m_IncrementaProgressoEmpresaDelegate.Equals((object)handler))
+                            if (sinkHelper.m_IncrementaProgressoEmpresaDelegate != null && sinkHelper.m_IncrementaProgressoEmpresaDelegate.Equals(handler))
                             {
                                 m_aEventSinkHelpers.RemoveAt(index);
                                 m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -440,7 +440,7 @@ namespace Ponto4DLL
                                 }
                                 // The last sink was removed. The connection point is released, and
                                 // the next subscription looks it up again.
-                                Marshal.ReleaseComObject((object)m_ConnectionPoint);
+                                Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
                                 m_aEventSinkHelpers = null;
                                 break;
@@ -477,10 +477,10 @@ namespace Ponto4DLL
                 }
                 sinkHelper = new __Ponto4WebEnvioEmpresas_SinkHelper();
                 pdwCookie = 0;
-                m_ConnectionPoint.Advise((object)sinkHelper, out pdwCookie);
+                m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                 sinkHelper.m_dwCookie = pdwCookie;
                 sinkHelper.m_PreparaProgressoEmpresaDelegate = handler;
-                m_aEventSinkHelpers.Add((object)sinkHelper);
+                m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
@@ -506,7 +506,7 @@ namespace Ponto4DLL
                         while (true)
                         {
                             __Ponto4WebEnvioEmpresas_SinkHelper sinkHelper = (__Ponto4WebEnvioEmpresas_SinkHelper)m_aEventSinkHelpers[index];
-                            if (sinkHelper.m_PreparaProgressoEmpresaDelegate != null && sinkHelper.m_PreparaProgressoEmpresaDelegate.Equals((object)handler))
+                            if (sinkHelper.m_PreparaProgressoEmpresaDelegate != null && sinkHelper.m_PreparaProgressoEmpresaDelegate.Equals(handler))
                             {
                                 m_aEventSinkHelpers.RemoveAt(index);
                                 m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -514,7 +514,7 @@ namespace Ponto4DLL
                                 {
                                     break;
                                 }
-                                Marshal.ReleaseComObject((object)m_ConnectionPoint);
+                                Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
                                 m_aEventSinkHelpers = null;
                                 break;
@@ -545,7 +545,7 @@ namespace Ponto4DLL
         public void Dispose()
         {
             Finalize();
-            GC.SuppressFinalize((object)this);
+            GC.SuppressFinalize(this);
         }
     }
 
@@ -623,7 +623,7 @@ namespace Ponto4DLL
             guidBytes[15] = 9;
             guid = new Guid(guidBytes);
             m_ConnectionPointContainer.FindConnectionPoint(ref guid, out connectionPoint);
-            m_ConnectionPoint = (IConnectionPoint)(object)connectionPoint;
+            m_ConnectionPoint = connectionPoint;
             m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -643,10 +643,10 @@ namespace Ponto4DLL
                 pdwCookie = 0;
                 // Advise comes before the sink is recorded, so a failed Advise leaves the list
                 // untouched.
-                m_ConnectionPoint.Advise((object)sinkHelper, out pdwCookie);
+                m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                 sinkHelper.m_dwCookie = pdwCookie;
                 sinkHelper.m_PreparaProgressoFuncionarioDelegate = handler;
-                m_aEventSinkHelpers.Add((object)sinkHelper);
+                m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
@@ -674,7 +674,7 @@ namespace Ponto4DLL
                             __Ponto4WebFuncionarios_SinkHelper sinkHelper = (__Ponto4WebFuncionarios_SinkHelper)m_aEventSinkHelpers[index];
                             // Equality matching removes one sink per call. Sinks holding only the
                             // increment delegate are skipped.
-                            if (sinkHelper.m_PreparaProgressoFuncionarioDelegate != null && sinkHelper.m_PreparaProgressoFuncionarioDelegate.Equals((object)handler))
+                            if (sinkHelper.m_PreparaProgressoFuncionarioDelegate != null && sinkHelper.m_PreparaProgressoFuncionarioDelegate.Equals(handler))
                             {
                                 m_aEventSinkHelpers.RemoveAt(index);
                                 m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -686,7 +686,7 @@ namespace Ponto4DLL
                                 }
                                 // The last sink is gone. The connection point is released, and
                                 // Init will run again on the next add.
-                                Marshal.ReleaseComObject((object)m_ConnectionPoint);
+                                Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
                                 m_aEventSinkHelpers = null;
                                 break;
@@ -723,10 +723,10 @@ namespace Ponto4DLL
                 }
                 sinkHelper = new __Ponto4WebFuncionarios_SinkHelper();
                 pdwCookie = 0;
-                m_ConnectionPoint.Advise((object)sinkHelper, out pdwCookie);
+                m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                 sinkHelper.m_dwCookie = pdwCookie;
                 sinkHelper.m_IncrementaProgressoFuncionarioDelegate = handler;
-                m_aEventSinkHelpers.Add((object)sinkHelper);
+                m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
@@ -752,7 +752,7 @@ namespace Ponto4DLL
                         while (true)
                         {
                             __Ponto4WebFuncionarios_SinkHelper sinkHelper = (__Ponto4WebFuncionarios_SinkHelper)m_aEventSinkHelpers[index];
-                            if (sinkHelper.m_IncrementaProgressoFuncionarioDelegate != null && sinkHelper.m_IncrementaProgressoFuncionarioDelegate.Equals((object)handler))
+                            if (sinkHelper.m_IncrementaProgressoFuncionarioDelegate != null && sinkHelper.m_IncrementaProgressoFuncionarioDelegate.Equals(handler))
                             {
                                 m_aEventSinkHelpers.RemoveAt(index);
                                 m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -760,7 +760,7 @@ namespace Ponto4DLL
                                 {
                                     break;
                                 }
-                                Marshal.ReleaseComObject((object)m_ConnectionPoint);
+                                Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
                                 m_aEventSinkHelpers = null;
                                 break;
@@ -791,7 +791,7 @@ namespace Ponto4DLL
         public void Dispose()
         {
             Finalize();
-            GC.SuppressFinalize((object)this);
+            GC.SuppressFinalize(this);
         }
     }
 
@@ -872,7 +872,7 @@ namespace Ponto4DLL
             guidBytes[15] = 197;
             guid = new Guid(guidBytes);
             m_ConnectionPointContainer.FindConnectionPoint(ref guid, out connectionPoint);
-            m_ConnectionPoint = (IConnectionPoint)(object)connectionPoint;
+            m_ConnectionPoint = connectionPoint;
             m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -892,10 +892,10 @@ namespace Ponto4DLL
                 pdwCookie = 0;
                 // Advise comes before the sink is recorded, so a failed Advise leaves the list
                 // untouched.
-                m_ConnectionPoint.Advise((object)sinkHelper, out pdwCookie);
+                m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                 sinkHelper.m_dwCookie = pdwCookie;
                 sinkHelper.m_ProgressoDelegate = handler;
-                m_aEventSinkHelpers.Add((object)sinkHelper);
+                m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
@@ -923,7 +923,7 @@ namespace Ponto4DLL
                             __clsIMP_FUNCIONARIOS_SinkHelper sinkHelper = (__clsIMP_FUNCIONARIOS_SinkHelper)m_aEventSinkHelpers[index];
                             // Only the first sink with an equal delegate is removed. A sink that
                             // holds only the overwrite-prompt delegate is skipped.
-                            if (sinkHelper.m_ProgressoDelegate != null && sinkHelper.m_ProgressoDelegate.Equals((object)handler))
+                            if (sinkHelper.m_ProgressoDelegate != null && sinkHelper.m_ProgressoDelegate.Equals(handler))
                             {
                                 m_aEventSinkHelpers.RemoveAt(index);
                                 m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -935,7 +935,7 @@ namespace Ponto4DLL
                                 }
                                 // The last sink was removed. The connection point is released, and
                                 // the next add looks it up again.
-                                Marshal.ReleaseComObject((object)m_ConnectionPoint);
+                                Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
                                 m_aEventSinkHelpers = null;
                                 break;
@@ -972,10 +972,10 @@ namespace Ponto4DLL
                 }
                 sinkHelper = new __clsIMP_FUNCIONARIOS_SinkHelper();
                 pdwCookie = 0;
-                m_ConnectionPoint.Advise((object)sinkHelper, out pdwCookie);
+                m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                 sinkHelper.m_dwCookie = pdwCookie;
                 sinkHelper.m_PerguntaSobrescreverDelegate = handler;
-                m_aEventSinkHelpers.Add((object)sinkHelper);
+                m_aEventSinkHelpers.Add(sinkHelper);
             }
             finally
             {
@@ -1004,7 +1004,7 @@ namespace Ponto4DLL
                             // A null handler never matches, because the null check comes first. A
                             // sink advised with a null handler is therefore never unadvised by
                             // this method.
-                            if (sinkHelper.m_PerguntaSobrescreverDelegate != null && sinkHelper.m_PerguntaSobrescreverDelegate.Equals((object)handler))
+                            if (sinkHelper.m_PerguntaSobrescreverDelegate != null && sinkHelper.m_PerguntaSobrescreverDelegate.Equals(handler))
                             {
                                 m_aEventSinkHelpers.RemoveAt(index);
                                 m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -1012,7 +1012,7 @@ namespace Ponto4DLL
                                 {
                                     break;
                                 }
-                                Marshal.ReleaseComObject((object)m_ConnectionPoint);
+                                Marshal.ReleaseComObject(m_ConnectionPoint);
                                 m_ConnectionPoint = null;
                                 m_aEventSinkHelpers = null;
                                 break;
@@ -1043,7 +1043,7 @@ namespace Ponto4DLL
         public void Dispose()
         {
             Finalize();
-            GC.SuppressFinalize((object)this);
+            GC.SuppressFinalize(this);
         }
     }
 

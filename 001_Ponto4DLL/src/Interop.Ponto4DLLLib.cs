@@ -27,17 +27,15 @@ namespace Ponto4DLL
         /// </summary>
         private void Init()
         {
-            // First time in force Connection Point Container object
-            System.Runtime.InteropServices.ComTypes.IConnectionPointContainer castConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)m_ConnectionPointContainer;
             // Temporary connection point object
             System.Runtime.InteropServices.ComTypes.IConnectionPoint tempConnectionPoint = null;
             // Temp guid object
             System.Guid tempGuid = new System.Guid(new byte[] { 53, 109, 197, 98, 253, 62, 190, 68, 
                                                                 132, 149, 219, 3, 210, 174, 228, 220 });
             // Find the right connection point
-            castConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
+            m_ConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
             // oh, Boy! We find it!!!
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)tempConnectionPoint;
+            m_ConnectionPoint = tempConnectionPoint;
             // Init event helpers array
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
@@ -256,17 +254,15 @@ namespace Ponto4DLL
         /// </summary>
         private void Init()
         {
-            // First time in force Connection Point Container object
-            System.Runtime.InteropServices.ComTypes.IConnectionPointContainer castConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)m_ConnectionPointContainer;
             // Temporary connection point object
             System.Runtime.InteropServices.ComTypes.IConnectionPoint tempConnectionPoint = null;
             // Temp guid object
             System.Guid tempGuid = new System.Guid(new byte[] { 6, 66, 135, 236, 92, 87, 79, 73, 
                                                                 159, 195, 129, 163, 253, 2, 56, 163 });
             // Find the right connection point
-            castConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
+            m_ConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
             // oh, Boy! We find it!!!
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)tempConnectionPoint;
+            m_ConnectionPoint = tempConnectionPoint;
             // Init event helpers array
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
@@ -603,17 +599,15 @@ namespace Ponto4DLL
         /// </summary>
         private void Init()
         {
-            // First time in force Connection Point Container object
-            System.Runtime.InteropServices.ComTypes.IConnectionPointContainer castConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)m_ConnectionPointContainer;
             // Temporary connection point object
             System.Runtime.InteropServices.ComTypes.IConnectionPoint tempConnectionPoint = null;
             // Temp guid object
             System.Guid tempGuid = new System.Guid(new byte[] { 203, 213, 118, 245, 14, 81, 63, 72, 
                                                                 164, 6, 136, 71, 47, 255, 131, 156 });
             // Find the right connection point
-            castConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
+            m_ConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
             // oh, Boy! We find it!!!
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)tempConnectionPoint;
+            m_ConnectionPoint = tempConnectionPoint;
             // Init event helpers array
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
@@ -1091,17 +1085,15 @@ namespace Ponto4DLL
         /// </summary>
         private void Init()
         {
-            // First time in force Connection Point Container object
-            System.Runtime.InteropServices.ComTypes.IConnectionPointContainer castConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)m_ConnectionPointContainer;
             // Temporary connection point object
             System.Runtime.InteropServices.ComTypes.IConnectionPoint tempConnectionPoint = null;
             // Temp guid object
             System.Guid tempGuid = new System.Guid(new byte[] { 174, 63, 53, 248, 221, 160, 215, 73, 
                                                                 180, 244, 147, 1, 97, 42, 175, 246 });
             // Find the right connection point
-            castConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
+            m_ConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
             // oh, Boy! We find it!!!
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)tempConnectionPoint;
+            m_ConnectionPoint = tempConnectionPoint;
             // Init event helpers array
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }

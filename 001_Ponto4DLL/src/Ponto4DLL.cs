@@ -88,7 +88,7 @@ namespace Ponto4DLL
 			// A failed lookup throws before m_ConnectionPoint is set, so it stays null and the
 			// next add tries Init again.
 			m_ConnectionPointContainer.FindConnectionPoint(ref tmpIID, out tmpConnectionPoint);
-			m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)tmpConnectionPoint;
+			m_ConnectionPoint = tmpConnectionPoint;
 
 			//  initialize arraylist
 			m_aEventSinkHelpers = new System.Collections.ArrayList();

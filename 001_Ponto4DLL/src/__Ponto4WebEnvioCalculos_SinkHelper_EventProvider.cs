@@ -52,7 +52,7 @@ namespace Ponto4DLL {
    System.Guid g = new System.Guid(new byte[] {0xb1, 0x19, 0x12, 0x8d, 0x1c, 0x43, 0x8c, 0x44, 0xb5, 0x27, 0x4d, 0xf3, 0x72, 0xa3, 0x47, 0xe});
    
    this.m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
-   this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint) (tmp));
+   this.m_ConnectionPoint = tmp;
    this.m_aEventSinkHelpers = new System.Collections.ArrayList();
   }
   

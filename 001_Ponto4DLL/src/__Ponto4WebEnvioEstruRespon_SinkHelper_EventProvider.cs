@@ -53,7 +53,7 @@ namespace Ponto4DLL {
    System.Guid g = new System.Guid(new byte[] {0x1d, 0xf7, 0xcb, 0xa7, 0x3d, 0x76, 0x66, 0x4a, 0xad, 0xb5, 0x6c, 0x90, 0x90, 0xba, 0xd8, 0xd3});
    
    this.m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
-   this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint) (tmp));
+   this.m_ConnectionPoint = tmp;
    this.m_aEventSinkHelpers = new System.Collections.ArrayList();
   }
   

@@ -53,7 +53,7 @@ namespace Ponto4DLL {
    System.Guid g = new System.Guid(new byte[] {0x88, 0xc4, 0x29, 0xe6, 0xe7, 0x75, 0xfe, 0x46, 0x90, 0x6d, 0xb4, 0xb5, 0x7f, 0x8b, 0xf4, 0xb8});
    
    this.m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
-   this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint) (tmp));
+   this.m_ConnectionPoint = tmp;
    this.m_aEventSinkHelpers = new System.Collections.ArrayList();
   }
   

@@ -28,7 +28,7 @@ namespace Ponto4DLL
             // FindConnectionPoint throws.
             Guid riid = new Guid(new byte[] { 0xd0, 0xa4, 0x18, 0x61, 0x91, 0x19, 0x87, 0x4d, 0x97, 0xc3, 0xe6, 0x27, 100, 0xfb, 0xe3, 0xf4 });
             this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out ppCP);
-            this.m_ConnectionPoint = (IConnectionPoint) ppCP;
+            this.m_ConnectionPoint = ppCP;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 

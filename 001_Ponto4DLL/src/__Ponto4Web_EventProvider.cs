@@ -34,7 +34,7 @@ namespace Ponto4DLL
             // otherwise FindConnectionPoint throws and no handler is attached.
             Guid riid = new Guid(new byte[] { 250, 0x67, 0xde, 0xf8, 0x79, 0xdf, 0xd9, 0x45, 0xbd, 0xfc, 0x90, 0xf9, 0xa1, 0x9c, 250, 0x1a });
             this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out ppCP);
-            this.m_ConnectionPoint = (IConnectionPoint) ppCP;
+            this.m_ConnectionPoint = ppCP;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 

@@ -63,7 +63,7 @@ namespace Ponto4DLL {
    System.Guid g = new System.Guid(new byte[] {0xa, 0x91, 0xab, 0x55, 0x1a, 0xf, 0x1d, 0x49, 0xab, 0x9b, 0x47, 0xf4, 0x4f, 0x94, 0x95, 0x1e});
    
    this.m_ConnectionPointContainer.FindConnectionPoint(ref g, out tmp);
-   this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint) (tmp));
+   this.m_ConnectionPoint = tmp;
    this.m_aEventSinkHelpers = new System.Collections.ArrayList();
   }
   

@@ -21,7 +21,7 @@ namespace Ponto4DLL
             // exposes, otherwise FindConnectionPoint throws and the add fails.
             Guid riid = new Guid(new byte[] { 0xd4, 0xd6, 0xa1, 0x37, 0x92, 0x7b, 0x53, 70, 0xad, 0x4f, 0x16, 0x3e, 0xb3, 0x6b, 0x27, 0xd0 });
             this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out ppCP);
-            this.m_ConnectionPoint = (IConnectionPoint) ppCP;
+            this.m_ConnectionPoint = ppCP;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 
