@@ -38,25 +38,25 @@ namespace Ponto4DLL
         /// </summary>
         public void add_PreparaProgressoJustificativa(__Ponto4WebEnvioJustificativa_PreparaProgressoJustificativaEventHandler handler)
         {
-            __Ponto4WebEnvioJustificativa_SinkHelper item;
-            bool flag = false;
+            __Ponto4WebEnvioJustificativa_SinkHelper helper;
+            bool lockTaken = false;
             try
             {
-                int num;
-                Monitor.Enter(this, ref flag);
+                int cookie;
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                item = new __Ponto4WebEnvioJustificativa_SinkHelper();
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
-                item.m_PreparaProgressoJustificativaDelegate = handler;
-                this.m_aEventSinkHelpers.Add(item);
+                helper = new __Ponto4WebEnvioJustificativa_SinkHelper();
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_PreparaProgressoJustificativaDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -69,10 +69,10 @@ namespace Ponto4DLL
         /// </summary>
         public void remove_PreparaProgressoJustificativa(__Ponto4WebEnvioJustificativa_PreparaProgressoJustificativaEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
@@ -101,7 +101,7 @@ namespace Ponto4DLL
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -114,25 +114,25 @@ namespace Ponto4DLL
         /// </summary>
         public void add_IncrementaProgressoJustificativa(__Ponto4WebEnvioJustificativa_IncrementaProgressoJustificativaEventHandler handler)
         {
-            __Ponto4WebEnvioJustificativa_SinkHelper item;
-            bool flag = false;
+            __Ponto4WebEnvioJustificativa_SinkHelper helper;
+            bool lockTaken = false;
             try
             {
-                int num;
-                Monitor.Enter(this, ref flag);
+                int cookie;
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                item = new __Ponto4WebEnvioJustificativa_SinkHelper();
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
-                item.m_IncrementaProgressoJustificativaDelegate = handler;
-                this.m_aEventSinkHelpers.Add(item);
+                helper = new __Ponto4WebEnvioJustificativa_SinkHelper();
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_IncrementaProgressoJustificativaDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -145,10 +145,10 @@ namespace Ponto4DLL
         /// </summary>
         public void remove_IncrementaProgressoJustificativa(__Ponto4WebEnvioJustificativa_IncrementaProgressoJustificativaEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
@@ -172,7 +172,7 @@ namespace Ponto4DLL
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }

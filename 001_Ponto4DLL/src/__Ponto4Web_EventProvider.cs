@@ -44,31 +44,31 @@ namespace Ponto4DLL
         /// </summary>
         public void add_PreparaProgressoTemporario(__Ponto4Web_PreparaProgressoTemporarioEventHandler handler)
         {
-            __Ponto4Web_SinkHelper item;
-            bool flag = false;
+            __Ponto4Web_SinkHelper helper;
+            bool lockTaken = false;
             try
             {
-                int num;
-                // The flag is set only when the lock is actually taken, so the finally block never
+                int cookie;
+                // lockTaken is set only when the lock is actually taken, so the finally block never
                 // exits a monitor this thread does not hold.
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 // Null after construction and after the last handler has been removed. Both cases
                 // need a fresh lookup.
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                item = new __Ponto4Web_SinkHelper();
+                helper = new __Ponto4Web_SinkHelper();
                 // If Advise throws, the helper is never added to the list and the handler stays
                 // unregistered. The connection point from Init is kept for the next attempt.
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
-                item.m_PreparaProgressoTemporarioDelegate = handler;
-                this.m_aEventSinkHelpers.Add(item);
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_PreparaProgressoTemporarioDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -81,10 +81,10 @@ namespace Ponto4DLL
         /// </summary>
         public void remove_PreparaProgressoTemporario(__Ponto4Web_PreparaProgressoTemporarioEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     // Count is read before RemoveAt. Count <= 1 therefore means the list has just
@@ -116,7 +116,7 @@ namespace Ponto4DLL
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -129,25 +129,25 @@ namespace Ponto4DLL
         /// </summary>
         public void add_PreparaProgressoPeriodo(__Ponto4Web_PreparaProgressoPeriodoEventHandler handler)
         {
-            __Ponto4Web_SinkHelper item;
-            bool flag = false;
+            __Ponto4Web_SinkHelper helper;
+            bool lockTaken = false;
             try
             {
-                int num;
-                Monitor.Enter(this, ref flag);
+                int cookie;
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                item = new __Ponto4Web_SinkHelper();
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
-                item.m_PreparaProgressoPeriodoDelegate = handler;
-                this.m_aEventSinkHelpers.Add(item);
+                helper = new __Ponto4Web_SinkHelper();
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_PreparaProgressoPeriodoDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -161,10 +161,10 @@ namespace Ponto4DLL
         /// </summary>
         public void remove_PreparaProgressoPeriodo(__Ponto4Web_PreparaProgressoPeriodoEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
@@ -188,7 +188,7 @@ namespace Ponto4DLL
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -201,25 +201,25 @@ namespace Ponto4DLL
         /// </summary>
         public void add_PreparaProgressoDados(__Ponto4Web_PreparaProgressoDadosEventHandler handler)
         {
-            __Ponto4Web_SinkHelper item;
-            bool flag = false;
+            __Ponto4Web_SinkHelper helper;
+            bool lockTaken = false;
             try
             {
-                int num;
-                Monitor.Enter(this, ref flag);
+                int cookie;
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                item = new __Ponto4Web_SinkHelper();
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
-                item.m_PreparaProgressoDadosDelegate = handler;
-                this.m_aEventSinkHelpers.Add(item);
+                helper = new __Ponto4Web_SinkHelper();
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_PreparaProgressoDadosDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -232,10 +232,10 @@ namespace Ponto4DLL
         /// </summary>
         public void remove_PreparaProgressoDados(__Ponto4Web_PreparaProgressoDadosEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
@@ -259,7 +259,7 @@ namespace Ponto4DLL
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -272,25 +272,25 @@ namespace Ponto4DLL
         /// </summary>
         public void add_PreparaProgressoConfiguracoes(__Ponto4Web_PreparaProgressoConfiguracoesEventHandler handler)
         {
-            __Ponto4Web_SinkHelper item;
-            bool flag = false;
+            __Ponto4Web_SinkHelper helper;
+            bool lockTaken = false;
             try
             {
-                int num;
-                Monitor.Enter(this, ref flag);
+                int cookie;
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                item = new __Ponto4Web_SinkHelper();
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
-                item.m_PreparaProgressoConfiguracoesDelegate = handler;
-                this.m_aEventSinkHelpers.Add(item);
+                helper = new __Ponto4Web_SinkHelper();
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_PreparaProgressoConfiguracoesDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -304,10 +304,10 @@ namespace Ponto4DLL
         /// </summary>
         public void remove_PreparaProgressoConfiguracoes(__Ponto4Web_PreparaProgressoConfiguracoesEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
@@ -331,7 +331,7 @@ namespace Ponto4DLL
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -344,25 +344,25 @@ namespace Ponto4DLL
         /// </summary>
         public void add_IncrementaProgressoTemporario(__Ponto4Web_IncrementaProgressoTemporarioEventHandler handler)
         {
-            __Ponto4Web_SinkHelper item;
-            bool flag = false;
+            __Ponto4Web_SinkHelper helper;
+            bool lockTaken = false;
             try
             {
-                int num;
-                Monitor.Enter(this, ref flag);
+                int cookie;
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                item = new __Ponto4Web_SinkHelper();
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
-                item.m_IncrementaProgressoTemporarioDelegate = handler;
-                this.m_aEventSinkHelpers.Add(item);
+                helper = new __Ponto4Web_SinkHelper();
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_IncrementaProgressoTemporarioDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -375,10 +375,10 @@ namespace Ponto4DLL
         /// </summary>
         public void remove_IncrementaProgressoTemporario(__Ponto4Web_IncrementaProgressoTemporarioEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
@@ -402,7 +402,7 @@ namespace Ponto4DLL
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -415,25 +415,25 @@ namespace Ponto4DLL
         /// </summary>
         public void add_IncrementaProgressoPeriodo(__Ponto4Web_IncrementaProgressoPeriodoEventHandler handler)
         {
-            __Ponto4Web_SinkHelper item;
-            bool flag = false;
+            __Ponto4Web_SinkHelper helper;
+            bool lockTaken = false;
             try
             {
-                int num;
-                Monitor.Enter(this, ref flag);
+                int cookie;
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                item = new __Ponto4Web_SinkHelper();
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
-                item.m_IncrementaProgressoPeriodoDelegate = handler;
-                this.m_aEventSinkHelpers.Add(item);
+                helper = new __Ponto4Web_SinkHelper();
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_IncrementaProgressoPeriodoDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -447,10 +447,10 @@ namespace Ponto4DLL
         /// </summary>
         public void remove_IncrementaProgressoPeriodo(__Ponto4Web_IncrementaProgressoPeriodoEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
@@ -474,7 +474,7 @@ namespace Ponto4DLL
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -487,25 +487,25 @@ namespace Ponto4DLL
         /// </summary>
         public void add_IncrementaProgressoDados(__Ponto4Web_IncrementaProgressoDadosEventHandler handler)
         {
-            __Ponto4Web_SinkHelper item;
-            bool flag = false;
+            __Ponto4Web_SinkHelper helper;
+            bool lockTaken = false;
             try
             {
-                int num;
-                Monitor.Enter(this, ref flag);
+                int cookie;
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                item = new __Ponto4Web_SinkHelper();
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
-                item.m_IncrementaProgressoDadosDelegate = handler;
-                this.m_aEventSinkHelpers.Add(item);
+                helper = new __Ponto4Web_SinkHelper();
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_IncrementaProgressoDadosDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -518,10 +518,10 @@ namespace Ponto4DLL
         /// </summary>
         public void remove_IncrementaProgressoDados(__Ponto4Web_IncrementaProgressoDadosEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
@@ -545,7 +545,7 @@ namespace Ponto4DLL
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -558,25 +558,25 @@ namespace Ponto4DLL
         /// </summary>
         public void add_IncrementaProgressoConfiguracoes(__Ponto4Web_IncrementaProgressoConfiguracoesEventHandler handler)
         {
-            __Ponto4Web_SinkHelper item;
-            bool flag = false;
+            __Ponto4Web_SinkHelper helper;
+            bool lockTaken = false;
             try
             {
-                int num;
-                Monitor.Enter(this, ref flag);
+                int cookie;
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                item = new __Ponto4Web_SinkHelper();
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
-                item.m_IncrementaProgressoConfiguracoesDelegate = handler;
-                this.m_aEventSinkHelpers.Add(item);
+                helper = new __Ponto4Web_SinkHelper();
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_IncrementaProgressoConfiguracoesDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -590,10 +590,10 @@ namespace Ponto4DLL
         /// </summary>
         public void remove_IncrementaProgressoConfiguracoes(__Ponto4Web_IncrementaProgressoConfiguracoesEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
@@ -617,7 +617,7 @@ namespace Ponto4DLL
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }

@@ -31,25 +31,25 @@ namespace Ponto4DLL
         /// </summary>
         public void add_Processo(__clsREGS_OFFLINE_ProcessoEventHandler handler)
         {
-            __clsREGS_OFFLINE_SinkHelper item;
-            bool flag = false;
+            __clsREGS_OFFLINE_SinkHelper helper;
+            bool lockTaken = false;
             try
             {
-                int num;
-                Monitor.Enter(this, ref flag);
+                int cookie;
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_ConnectionPoint == null)
                 {
                     this.Init();
                 }
-                item = new __clsREGS_OFFLINE_SinkHelper();
-                this.m_ConnectionPoint.Advise(item, out num);
-                item.m_dwCookie = num;
-                item.m_ProcessoDelegate = handler;
-                this.m_aEventSinkHelpers.Add(item);
+                helper = new __clsREGS_OFFLINE_SinkHelper();
+                this.m_ConnectionPoint.Advise(helper, out cookie);
+                helper.m_dwCookie = cookie;
+                helper.m_ProcessoDelegate = handler;
+                this.m_aEventSinkHelpers.Add(helper);
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
@@ -62,10 +62,10 @@ namespace Ponto4DLL
         /// </summary>
         public void remove_Processo(__clsREGS_OFFLINE_ProcessoEventHandler handler)
         {
-            bool flag = false;
+            bool lockTaken = false;
             try
             {
-                Monitor.Enter(this, ref flag);
+                Monitor.Enter(this, ref lockTaken);
                 if (this.m_aEventSinkHelpers != null)
                 {
                     int count = this.m_aEventSinkHelpers.Count;
@@ -91,7 +91,7 @@ namespace Ponto4DLL
             }
             finally
             {
-                if (flag)
+                if (lockTaken)
                 {
                     Monitor.Exit(this);
                 }
