@@ -72,8 +72,8 @@ namespace Ponto4DLL
 
         private void Init()
         {
-            IConnectionPoint connectionPoint = default(IConnectionPoint);
-            Guid guid = default(Guid);
+            IConnectionPoint connectionPoint;
+            Guid guid;
             byte[] guidBytes = new byte[16];
             guidBytes[0] = 19;
             guidBytes[1] = 13;
@@ -108,8 +108,8 @@ namespace Ponto4DLL
 
         public void add_IncrementaProgressoConfiguracoes(__Ponto4WebEnvioConfiguracoes_IncrementaProgressoConfiguracoesEventHandler handler)
         {
-            __Ponto4WebEnvioConfiguracoes_SinkHelper sinkHelper = default(__Ponto4WebEnvioConfiguracoes_SinkHelper);
-            int pdwCookie = default(int);
+            __Ponto4WebEnvioConfiguracoes_SinkHelper sinkHelper;
+            int pdwCookie;
             bool lockTaken = false;
             try
             {
@@ -127,7 +127,6 @@ namespace Ponto4DLL
                 // could carry both delegates. The delegate left unset stays null, so a COM call
                 // for the other event on this sink does nothing.
                 sinkHelper = new __Ponto4WebEnvioConfiguracoes_SinkHelper();
-                pdwCookie = 0;
                 // Advise runs before the sink is recorded, so if it throws, the list is unchanged
                 // and no cookie is left to unadvise. A call that arrives before the delegate below
                 // is set finds it null and is ignored.
@@ -212,8 +211,8 @@ namespace Ponto4DLL
 
         public void add_PreparaProgressoConfiguracoes(__Ponto4WebEnvioConfiguracoes_PreparaProgressoConfiguracoesEventHandler handler)
         {
-            __Ponto4WebEnvioConfiguracoes_SinkHelper sinkHelper = default(__Ponto4WebEnvioConfiguracoes_SinkHelper);
-            int pdwCookie = default(int);
+            __Ponto4WebEnvioConfiguracoes_SinkHelper sinkHelper;
+            int pdwCookie;
             bool lockTaken = false;
             try
             {
@@ -223,7 +222,6 @@ namespace Ponto4DLL
                     Init();
                 }
                 sinkHelper = new __Ponto4WebEnvioConfiguracoes_SinkHelper();
-                pdwCookie = 0;
                 m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                 sinkHelper.m_dwCookie = pdwCookie;
                 sinkHelper.m_PreparaProgressoConfiguracoesDelegate = handler;
@@ -356,8 +354,8 @@ namespace Ponto4DLL
         /// </summary>
         private void Init()
         {
-            IConnectionPoint connectionPoint = default(IConnectionPoint);
-            Guid guid = default(Guid);
+            IConnectionPoint connectionPoint;
+            Guid guid;
             byte[] guidBytes = new byte[16];
             guidBytes[0] = 99;
             guidBytes[1] = 115;
@@ -383,8 +381,8 @@ namespace Ponto4DLL
 
         public void add_IncrementaProgressoEmpresa(__Ponto4WebEnvioEmpresas_IncrementaProgressoEmpresaEventHandler handler)
         {
-            __Ponto4WebEnvioEmpresas_SinkHelper sinkHelper = default(__Ponto4WebEnvioEmpresas_SinkHelper);
-            int pdwCookie = default(int);
+            __Ponto4WebEnvioEmpresas_SinkHelper sinkHelper;
+            int pdwCookie;
             bool lockTaken = false;
             try
             {
@@ -394,7 +392,6 @@ namespace Ponto4DLL
                     Init();
                 }
                 sinkHelper = new __Ponto4WebEnvioEmpresas_SinkHelper();
-                pdwCookie = 0;
                 // Advise comes before the sink is recorded, so a failed Advise leaves the list
                 // untouched.
                 m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
@@ -465,8 +462,8 @@ namespace Ponto4DLL
 
         public void add_PreparaProgressoEmpresa(__Ponto4WebEnvioEmpresas_PreparaProgressoEmpresaEventHandler handler)
         {
-            __Ponto4WebEnvioEmpresas_SinkHelper sinkHelper = default(__Ponto4WebEnvioEmpresas_SinkHelper);
-            int pdwCookie = default(int);
+            __Ponto4WebEnvioEmpresas_SinkHelper sinkHelper;
+            int pdwCookie;
             bool lockTaken = false;
             try
             {
@@ -476,7 +473,6 @@ namespace Ponto4DLL
                     Init();
                 }
                 sinkHelper = new __Ponto4WebEnvioEmpresas_SinkHelper();
-                pdwCookie = 0;
                 m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                 sinkHelper.m_dwCookie = pdwCookie;
                 sinkHelper.m_PreparaProgressoEmpresaDelegate = handler;
@@ -602,8 +598,8 @@ namespace Ponto4DLL
         /// </summary>
         private void Init()
         {
-            IConnectionPoint connectionPoint = default(IConnectionPoint);
-            Guid guid = default(Guid);
+            IConnectionPoint connectionPoint;
+            Guid guid;
             byte[] guidBytes = new byte[16];
             guidBytes[0] = 79;
             guidBytes[1] = 86;
@@ -629,8 +625,8 @@ namespace Ponto4DLL
 
         public void add_PreparaProgressoFuncionario(__Ponto4WebFuncionarios_PreparaProgressoFuncionarioEventHandler handler)
         {
-            __Ponto4WebFuncionarios_SinkHelper sinkHelper = default(__Ponto4WebFuncionarios_SinkHelper);
-            int pdwCookie = default(int);
+            __Ponto4WebFuncionarios_SinkHelper sinkHelper;
+            int pdwCookie;
             bool lockTaken = false;
             try
             {
@@ -640,7 +636,6 @@ namespace Ponto4DLL
                     Init();
                 }
                 sinkHelper = new __Ponto4WebFuncionarios_SinkHelper();
-                pdwCookie = 0;
                 // Advise comes before the sink is recorded, so a failed Advise leaves the list
                 // untouched.
                 m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
@@ -711,8 +706,8 @@ namespace Ponto4DLL
 
         public void add_IncrementaProgressoFuncionario(__Ponto4WebFuncionarios_IncrementaProgressoFuncionarioEventHandler handler)
         {
-            __Ponto4WebFuncionarios_SinkHelper sinkHelper = default(__Ponto4WebFuncionarios_SinkHelper);
-            int pdwCookie = default(int);
+            __Ponto4WebFuncionarios_SinkHelper sinkHelper;
+            int pdwCookie;
             bool lockTaken = false;
             try
             {
@@ -722,7 +717,6 @@ namespace Ponto4DLL
                     Init();
                 }
                 sinkHelper = new __Ponto4WebFuncionarios_SinkHelper();
-                pdwCookie = 0;
                 m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                 sinkHelper.m_dwCookie = pdwCookie;
                 sinkHelper.m_IncrementaProgressoFuncionarioDelegate = handler;
@@ -851,8 +845,8 @@ namespace Ponto4DLL
         /// </summary>
         private void Init()
         {
-            IConnectionPoint connectionPoint = default(IConnectionPoint);
-            Guid guid = default(Guid);
+            IConnectionPoint connectionPoint;
+            Guid guid;
             byte[] guidBytes = new byte[16];
             guidBytes[0] = 18;
             guidBytes[1] = 120;
@@ -878,8 +872,8 @@ namespace Ponto4DLL
 
         public void add_Progresso(__clsIMP_FUNCIONARIOS_ProgressoEventHandler handler)
         {
-            __clsIMP_FUNCIONARIOS_SinkHelper sinkHelper = default(__clsIMP_FUNCIONARIOS_SinkHelper);
-            int pdwCookie = default(int);
+            __clsIMP_FUNCIONARIOS_SinkHelper sinkHelper;
+            int pdwCookie;
             bool lockTaken = false;
             try
             {
@@ -889,7 +883,6 @@ namespace Ponto4DLL
                     Init();
                 }
                 sinkHelper = new __clsIMP_FUNCIONARIOS_SinkHelper();
-                pdwCookie = 0;
                 // Advise comes before the sink is recorded, so a failed Advise leaves the list
                 // untouched.
                 m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
@@ -960,8 +953,8 @@ namespace Ponto4DLL
 
         public void add_PerguntaSobrescrever(__clsIMP_FUNCIONARIOS_PerguntaSobrescreverEventHandler handler)
         {
-            __clsIMP_FUNCIONARIOS_SinkHelper sinkHelper = default(__clsIMP_FUNCIONARIOS_SinkHelper);
-            int pdwCookie = default(int);
+            __clsIMP_FUNCIONARIOS_SinkHelper sinkHelper;
+            int pdwCookie;
             bool lockTaken = false;
             try
             {
@@ -971,7 +964,6 @@ namespace Ponto4DLL
                     Init();
                 }
                 sinkHelper = new __clsIMP_FUNCIONARIOS_SinkHelper();
-                pdwCookie = 0;
                 m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                 sinkHelper.m_dwCookie = pdwCookie;
                 sinkHelper.m_PerguntaSobrescreverDelegate = handler;
