@@ -3,8 +3,8 @@ namespace Ponto4DLL
     using System;
     using System.Runtime.InteropServices;
 
-    // Class interfaces whose coclasses in Ponto4DLL.cs implement them. The files give no IID for
-    // them, so they carry no Guid and are not ComImport.
+    // Class interfaces whose coclasses in Ponto4DLL.cs implement them. No IID is known for them,
+    // so they carry no Guid and are not ComImport.
     public interface _ArquivarCalculos
     {
         [DispId(0x60030000)] TResultadoSalvarConfigArquivarCalculos SalvaConfiguracoes([In] System.DateTime dataArquivar, [In, Out] ref Array respostaErroPeriodo);
@@ -135,7 +135,7 @@ namespace Ponto4DLL
 #pragma warning restore CS0684
 
     // Interface of the offline-records object that __clsEQUIPAMENTO's TemRejeitados hands over; its
-    // events come through __clsREGS_OFFLINE_Event. No class for it is in these files.
+    // events come through __clsREGS_OFFLINE_Event. No class for it is declared here.
     public interface clsREGS_OFFLINE : __clsREGS_OFFLINE_Event
     {
     }
@@ -145,7 +145,8 @@ namespace Ponto4DLL
     {
     }
 
-    // Enums of the type library that the members above take; the files name no values but one.
+    // Enums of the type library that the members above take; of their values, only the one that a
+    // parameter default names is declared.
     public enum TEstadoPeriferico
     {
     }
