@@ -118,7 +118,7 @@ Public Class frmMANUTENCAO_BIOMETRIA
 
     End Sub
 
-    Private Sub btnAPAGAR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAPAGAR_EQUIP.Click
+    Private Sub btnAPAGAR_EQUIP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAPAGAR_EQUIP.Click
         Dim listaDeCodigos As New List(Of String)
 
         Dim retorno As New RetornoComunicacao
@@ -382,29 +382,27 @@ Public Class frmMANUTENCAO_BIOMETRIA
     Private Sub AtualizaGridSistema()
         Dim sql As String
         Dim conn = m_funcionariosDigitais.RetornaConexao
-        Dim selectValue As String = String.Empty
+        Dim prefixoTemplate As String = String.Empty
 
         ' Picks the template_codigo prefix for the configured biometry type and, for Mid, the
         ' clock model. Only templates with that prefix are listed.
         Select Case m_geral.ObterTipoBiometria()
             Case Utils.TipoBiometria.BiometriaSagem
-                selectValue = "SG"
+                prefixoTemplate = "SG"
 
             Case Utils.TipoBiometria.BiometriaSuprema
-                selectValue = "SP"
+                prefixoTemplate = "SP"
 
             Case Utils.TipoBiometria.BiometriaMid
-                Dim t = m_geral.ObterModeloEquipamento()
-
-                Select Case t
+                Select Case m_geral.ObterModeloEquipamento()
                     Case org.cesar.dmplight.watchComm.api.WatchProtocolType.padron
-                        selectValue = "PP"
+                        prefixoTemplate = "PP"
 
                     Case org.cesar.dmplight.watchComm.api.WatchProtocolType.madis
-                        selectValue = "MP"
+                        prefixoTemplate = "MP"
 
                     Case Else
-                        selectValue = "MD"
+                        prefixoTemplate = "MD"
 
                 End Select
         End Select
@@ -414,7 +412,7 @@ Public Class frmMANUTENCAO_BIOMETRIA
                              WHERE fd.template_codigo LIKE '{0}%' AND f.invisivel = {1} ORDER BY f.nome"
 
         ' BooleanSQL writes false in the database's own syntax.
-        sql = String.Format(sql, selectValue, conn.BooleanSQL(False))
+        sql = String.Format(sql, prefixoTemplate, conn.BooleanSQL(False))
         Dim tabela As DataTable = conn.RetornaTabela(sql)
 
         ' The template is stored as bytes. It is copied as ASCII text into "template", which the
@@ -508,8 +506,7 @@ Public Class frmMANUTENCAO_BIOMETRIA
             Exit Sub
         End If
 
-        ' 36 is YesNo (4) plus Question (32).
-        If MsgBox("Deseja apagar as digitais selecionadas?", 36) = MsgBoxResult.No Then
+        If MsgBox("Deseja apagar as digitais selecionadas?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             Exit Sub
         End If
 

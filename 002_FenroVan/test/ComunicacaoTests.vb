@@ -347,7 +347,7 @@ registro;2026-01-06 08:01;31000000001
             Assert.Equal({"SG31000000001 TEMPLATEMARIA", "SG31000000002 TEMPLATEJOAO"}, sistema.Where(Function(t) t.StartsWith("SG3100000000")))
 
             Selecionar(tela.dgvDIGITAIS_EQUIPAMENTO, "Nº PIS/PASEP", "31000000001")
-            Chamar(tela, "btnAPAGAR_Click")
+            Chamar(tela, "btnAPAGAR_EQUIP_Click")
             Assert.Equal({"31000000002"}, m_relogio.Digitais.Keys)
             Assert.Equal({"31000000002"}, PisSelecionaveis(tela.dgvDIGITAIS_EQUIPAMENTO, "Nº PIS/PASEP"))
 
@@ -374,12 +374,12 @@ registro;2026-01-06 08:01;31000000001
 
         Using mensagens As New Mensagens(), tela As New frmMANUTENCAO_BIOMETRIA()
             tela.Show()
-            Chamar(tela, "btnAPAGAR_Click")
+            Chamar(tela, "btnAPAGAR_EQUIP_Click")
             Assert.Equal({"31000000001", "31000000002"}, m_relogio.Digitais.Keys)
 
             Chamar(tela, "btnLISTAR_Click")
             Chamar(tela, "btnMARCAR_EQUIP_Click")
-            Chamar(tela, "btnAPAGAR_Click")
+            Chamar(tela, "btnAPAGAR_EQUIP_Click")
             Assert.Empty(mensagens.Textos)
         End Using
         Assert.Equal({"31000000002"}, m_relogio.Digitais.Keys)
@@ -414,7 +414,7 @@ registro;2026-01-06 08:01;31000000001
     <InlineData("frmENVIAR", "lnkFUNCIONARIOS_LinkClicked")>
     <InlineData("frmRECEBER", "Coletar")>
     <InlineData("frmMANUTENCAO_BIOMETRIA", "btnLISTAR_Click")>
-    <InlineData("frmMANUTENCAO_BIOMETRIA", "btnAPAGAR_Click")>
+    <InlineData("frmMANUTENCAO_BIOMETRIA", "btnAPAGAR_EQUIP_Click")>
     <InlineData("frmMANUTENCAO_BIOMETRIA", "btnENVIAR_Click")>
     Public Sub ComORelogioParadoCadaBotaoMostraOErroEOLogGuardaACausa(nomeTela As String, botao As String)
         Ligar()

@@ -93,7 +93,7 @@ Public Class OnlineTests
     <InlineData("frmENVIAR", "lnkEMPRESA_LinkClicked", "Houve um erro ao enviar empresa para o equipamento")>
     <InlineData("frmENVIAR", "lnkFUNCIONARIOS_LinkClicked", "Houve um erro ao enviar funcionários para o equipamento")>
     <InlineData("frmMANUTENCAO_BIOMETRIA", "btnLISTAR_Click", "Houve um erro ao listar digitais do equipamento")>
-    <InlineData("frmMANUTENCAO_BIOMETRIA", "btnAPAGAR_Click", "Houve um erro ao apagar digitais do equipamento")>
+    <InlineData("frmMANUTENCAO_BIOMETRIA", "btnAPAGAR_EQUIP_Click", "Houve um erro ao apagar digitais do equipamento")>
     <InlineData("frmMANUTENCAO_BIOMETRIA", "btnENVIAR_Click", "Houve um erro ao enviar digitais para o equipamento")>
     Public Sub ServidorQueDerrubaAChamadaATelaMostraOErro(tela As String, manipulador As String, mensagem As String)
         Ligar(False)
