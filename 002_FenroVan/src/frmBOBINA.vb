@@ -17,24 +17,23 @@ Public Class frmBOBINA
     Private Sub VerificaStatusBobina()
 
         m_geral = New Galnelia.WatchComm.Geral(Sessao.NumeroEquipamento, Sessao.CaminhoAplicacao)
-        Dim m_IP_Equipamento As String = String.Empty
+        Dim ipEquipamento As String = String.Empty
         ' The config path and model are read before ObterIp is called for each equipment.
         m_geral.ObterCaminhoArquivoConfigs()
         m_geral.ObterModeloEquipamento()
 
         For Each EquipIDBobina As Integer In Galnelia.WatchComm.Utils.ListaEquipamentosBobina
 
-            Dim equip As Integer = EquipIDBobina
             ' Each equipment's IP comes from its own settings file.
-            m_geral = New Galnelia.WatchComm.Geral(equip, Sessao.CaminhoAplicacao)
+            m_geral = New Galnelia.WatchComm.Geral(EquipIDBobina, Sessao.CaminhoAplicacao)
 
             ' When ObterIp fails, the config message is recorded and no communication is tried.
-            If (Not m_geral.ObterIp(m_IP_Equipamento)) Then
+            If (Not m_geral.ObterIp(ipEquipamento)) Then
                 ' Arquivo INI não foi encontrado por isso não tentar se comunicar, retornar erro
                 InformaRespostaStatusBobina(EquipIDBobina, "Arquivo de configurações não encontrado")
             Else
                 ' Each equipment gets a Comunicacao with its own IP and port.
-                m_comunicacao = New Galnelia.WatchComm.Comunicacao(equip, Sessao.CaminhoAplicacao, m_IP_Equipamento)
+                m_comunicacao = New Galnelia.WatchComm.Comunicacao(EquipIDBobina, Sessao.CaminhoAplicacao, ipEquipamento)
 
                 Dim RetornoComm As New Galnelia.WatchComm.Comunicacao.RetornoComunicacao
 
@@ -42,7 +41,7 @@ Public Class frmBOBINA
 
                     If (Sessao.ReportarEventosOnline) Then
                         Galnelia.WatchComm.Utils.CriarCanalComunicacaoOnline()
-                        RetornoComm = Galnelia.WatchComm.Utils.ServicoOnline.ObterStatusBobinaMadisDimep(equip)
+                        RetornoComm = Galnelia.WatchComm.Utils.ServicoOnline.ObterStatusBobinaMadisDimep(EquipIDBobina)
                     Else
                         RetornoComm = m_comunicacao.ObterStatusBobina()
                     End If
