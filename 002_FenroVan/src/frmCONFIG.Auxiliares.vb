@@ -11,8 +11,8 @@ Partial Public Class frmCONFIG
         ' Only removable drives that are ready are listed (one that is not, such as an empty card
         ' reader, has no volume label to read). If there are none, the combo is bound to an empty
         ' table and nothing is selected.
-        Dim removableDriveList As System.IO.DriveInfo() = System.IO.DriveInfo.GetDrives()
-        For Each driveInfo As System.IO.DriveInfo In removableDriveList
+        Dim drives As System.IO.DriveInfo() = System.IO.DriveInfo.GetDrives()
+        For Each driveInfo As System.IO.DriveInfo In drives
             If driveInfo.DriveType = IO.DriveType.Removable AndAlso driveInfo.IsReady Then
                 Dim caminho As String = driveInfo.Name
                 ' Name has the form "E:\", so the first character is the drive letter. Example: a

@@ -286,9 +286,7 @@ Public Class frmENVIAR
 
     Private Sub SalvarDadosFuncionarioArquivoTxt(caminho As String)
 
-
-        Dim Retorno As New Comunicacao.RetornoComunicacao
-        Dim num_identificacao, nome_funcionario, funcionario_pis, tipo_cartao, cartao, pis_sem_zeros As String
+        Dim num_identificacao, nome_funcionario, funcionario_pis, tipo_cartao, cartao As String
 
         Using SR As New StreamReader(Sessao.CaminhoAplicacao & "fun_sai.txt", Encoding.Default)
             Using SWFuncionarios As New StreamWriter(caminho & "empregad.txt", False, Encoding.Default)
