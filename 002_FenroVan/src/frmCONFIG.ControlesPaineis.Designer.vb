@@ -12,7 +12,7 @@ Partial Class frmCONFIG
     Friend WithEvents chkSALVAR_USB As System.Windows.Forms.CheckBox
     Friend WithEvents pnlSELECIONAR_DRIVE As Galnelia.ControlsNet.secPANEL
     Friend WithEvents cboDRIVE As Galnelia.ControlsNet.secCOMBOBOX
-    Friend WithEvents lblTipoCorte As System.Windows.Forms.Label
+    Friend WithEvents lblDISPOSITIVO As System.Windows.Forms.Label
     Friend WithEvents btnDRIVE_FECHAR As Galnelia.ControlsNet.secBOTAO
     Friend WithEvents btnDRIVE_OK As Galnelia.ControlsNet.secBOTAO
     Friend WithEvents Label16 As System.Windows.Forms.Label

@@ -94,7 +94,7 @@ Partial Class frmCONFIG
         Me.lblVERSAO = New System.Windows.Forms.Label()
         Me.pnlSELECIONAR_DRIVE = New Galnelia.ControlsNet.secPANEL()
         Me.cboDRIVE = New Galnelia.ControlsNet.secCOMBOBOX()
-        Me.lblTipoCorte = New System.Windows.Forms.Label()
+        Me.lblDISPOSITIVO = New System.Windows.Forms.Label()
         Me.btnDRIVE_FECHAR = New Galnelia.ControlsNet.secBOTAO()
         Me.btnDRIVE_OK = New Galnelia.ControlsNet.secBOTAO()
         Me.Label16 = New System.Windows.Forms.Label()
@@ -1104,7 +1104,7 @@ Partial Class frmCONFIG
         'pnlSELECIONAR_DRIVE
         '
         Me.pnlSELECIONAR_DRIVE.Controls.Add(Me.cboDRIVE)
-        Me.pnlSELECIONAR_DRIVE.Controls.Add(Me.lblTipoCorte)
+        Me.pnlSELECIONAR_DRIVE.Controls.Add(Me.lblDISPOSITIVO)
         Me.pnlSELECIONAR_DRIVE.Controls.Add(Me.btnDRIVE_FECHAR)
         Me.pnlSELECIONAR_DRIVE.Controls.Add(Me.btnDRIVE_OK)
         Me.pnlSELECIONAR_DRIVE.Controls.Add(Me.Label16)
@@ -1124,14 +1124,14 @@ Partial Class frmCONFIG
         Me.cboDRIVE.Size = New System.Drawing.Size(217, 21)
         Me.cboDRIVE.TabIndex = 45
         '
-        'lblTipoCorte
+        'lblDISPOSITIVO
         '
-        Me.lblTipoCorte.AutoSize = True
-        Me.lblTipoCorte.Location = New System.Drawing.Point(7, 41)
-        Me.lblTipoCorte.Name = "lblTipoCorte"
-        Me.lblTipoCorte.Size = New System.Drawing.Size(69, 13)
-        Me.lblTipoCorte.TabIndex = 46
-        Me.lblTipoCorte.Text = "Dispositivo"
+        Me.lblDISPOSITIVO.AutoSize = True
+        Me.lblDISPOSITIVO.Location = New System.Drawing.Point(7, 41)
+        Me.lblDISPOSITIVO.Name = "lblDISPOSITIVO"
+        Me.lblDISPOSITIVO.Size = New System.Drawing.Size(69, 13)
+        Me.lblDISPOSITIVO.TabIndex = 46
+        Me.lblDISPOSITIVO.Text = "Dispositivo"
         '
         'btnDRIVE_FECHAR
         '

@@ -32,7 +32,7 @@ Partial Class frmENVIAR
         Me.lnkDATA_HORA = New System.Windows.Forms.LinkLabel()
         Me.pnlSELECIONAR_DRIVE = New Galnelia.ControlsNet.secPANEL()
         Me.cboDRIVE = New Galnelia.ControlsNet.secCOMBOBOX()
-        Me.lblTipoCorte = New System.Windows.Forms.Label()
+        Me.lblDISPOSITIVO = New System.Windows.Forms.Label()
         Me.btnDRIVE_FECHAR = New Galnelia.ControlsNet.secBOTAO()
         Me.btnDRIVE_OK = New Galnelia.ControlsNet.secBOTAO()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -122,7 +122,7 @@ Partial Class frmENVIAR
         'pnlSELECIONAR_DRIVE
         '
         Me.pnlSELECIONAR_DRIVE.Controls.Add(Me.cboDRIVE)
-        Me.pnlSELECIONAR_DRIVE.Controls.Add(Me.lblTipoCorte)
+        Me.pnlSELECIONAR_DRIVE.Controls.Add(Me.lblDISPOSITIVO)
         Me.pnlSELECIONAR_DRIVE.Controls.Add(Me.btnDRIVE_FECHAR)
         Me.pnlSELECIONAR_DRIVE.Controls.Add(Me.btnDRIVE_OK)
         Me.pnlSELECIONAR_DRIVE.Controls.Add(Me.Label3)
@@ -142,14 +142,14 @@ Partial Class frmENVIAR
         Me.cboDRIVE.Size = New System.Drawing.Size(217, 21)
         Me.cboDRIVE.TabIndex = 4
         '
-        'lblTipoCorte
+        'lblDISPOSITIVO
         '
-        Me.lblTipoCorte.AutoSize = True
-        Me.lblTipoCorte.Location = New System.Drawing.Point(7, 41)
-        Me.lblTipoCorte.Name = "lblTipoCorte"
-        Me.lblTipoCorte.Size = New System.Drawing.Size(69, 13)
-        Me.lblTipoCorte.TabIndex = 46
-        Me.lblTipoCorte.Text = "Dispositivo"
+        Me.lblDISPOSITIVO.AutoSize = True
+        Me.lblDISPOSITIVO.Location = New System.Drawing.Point(7, 41)
+        Me.lblDISPOSITIVO.Name = "lblDISPOSITIVO"
+        Me.lblDISPOSITIVO.Size = New System.Drawing.Size(69, 13)
+        Me.lblDISPOSITIVO.TabIndex = 46
+        Me.lblDISPOSITIVO.Text = "Dispositivo"
         '
         'btnDRIVE_FECHAR
         '
@@ -259,7 +259,7 @@ Partial Class frmENVIAR
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents pnlSELECIONAR_DRIVE As Galnelia.ControlsNet.secPANEL
     Friend WithEvents cboDRIVE As Galnelia.ControlsNet.secCOMBOBOX
-    Friend WithEvents lblTipoCorte As System.Windows.Forms.Label
+    Friend WithEvents lblDISPOSITIVO As System.Windows.Forms.Label
     Friend WithEvents btnDRIVE_FECHAR As Galnelia.ControlsNet.secBOTAO
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents btnDRIVE_OK As Galnelia.ControlsNet.secBOTAO
