@@ -5,7 +5,7 @@ Imports System.IO
 Imports System.Text
 
 Public Class frmENVIAR
-    Private IP, VersaoFirmware As String
+    Private IP, CaminhoArquivoConfigs As String
     Private Modelo As WatchProtocolType
     Private SalvarArquivoUsb As Boolean
     Private m_cpf As String
@@ -20,7 +20,7 @@ Public Class frmENVIAR
             End
         End If
         m_comunicacao = New Comunicacao(Sessao.NumeroEquipamento, Sessao.CaminhoAplicacao, IP)
-        VersaoFirmware = m_geral.ObterCaminhoArquivoConfigs()
+        CaminhoArquivoConfigs = m_geral.ObterCaminhoArquivoConfigs()
         Modelo = m_geral.ObterModeloEquipamento()
         SalvarArquivoUsb = m_geral.VerificarSalvarUsb()
         ' Only the digits of the company CPF are kept, and they are appended to the control_id
@@ -60,16 +60,16 @@ Public Class frmENVIAR
         dt.Columns.Add("caminho", GetType(String))
         dt.Columns.Add("descricao", GetType(String))
         Dim Drives() As IO.DriveInfo = IO.DriveInfo.GetDrives
-        For Each i As IO.DriveInfo In Drives
+        For Each unidade As IO.DriveInfo In Drives
             ' A drive that throws while being read, such as one that is not ready, is skipped. The
             ' rest of the drives are still listed.
             Try
-                If i.DriveType = IO.DriveType.Removable Then
-                    Dim txtCaminho As String = i.Name
+                If unidade.DriveType = IO.DriveType.Removable Then
+                    Dim txtCaminho As String = unidade.Name
                     ' The drive name starts with its letter. For example, "E:\" with no label is
                     ' listed as "Disco removível (E:)".
                     Dim txtLetra As String = txtCaminho.Substring(0, 1)
-                    Dim txtVolumeLabel As String = If(String.IsNullOrEmpty(i.VolumeLabel) = False, i.VolumeLabel, "Disco removível")
+                    Dim txtVolumeLabel As String = If(String.IsNullOrEmpty(unidade.VolumeLabel) = False, unidade.VolumeLabel, "Disco removível")
                     Dim txtDescricao As String = String.Format("{0} ({1}:)", txtVolumeLabel, txtLetra)
                     dt.Rows.Add(New Object() {txtCaminho, txtDescricao})
                 End If
