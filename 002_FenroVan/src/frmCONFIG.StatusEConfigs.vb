@@ -17,8 +17,6 @@ Partial Public Class frmCONFIG
 
 #End Region
 
-    'Exigido pelo Windows Form Designer
-
 #Region "Métodos Privados"
 
     ''' <summary>

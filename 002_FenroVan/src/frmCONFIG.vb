@@ -13,6 +13,7 @@ Partial Public Class frmCONFIG
     Private m_comunicacao As Comunicacao
     Private m_geral As Geral
 
+    'Exigido pelo Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
     Public Sub New()
